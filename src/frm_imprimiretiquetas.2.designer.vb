@@ -1,0 +1,55 @@
+Partial Class frm_imprimiretiquetas
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents Panel1 As Panel
+    Friend WithEvents lblTitulo As Label
+    Friend WithEvents bt_salir_imprimir As Button
+    Friend WithEvents Button1 As Button
+    Friend WithEvents Label4 As Label
+    Friend WithEvents GroupBox2 As GroupBox
+    Friend WithEvents grid_seleccion_2 As DataGridView
+    Friend WithEvents grid_seleccion As DataGridView
+    Friend WithEvents bt_confirmarcantidad As Button
+    Friend WithEvents txt_cantidadetiquetas As TextBox
+    Friend WithEvents lb_cantidad As Label
+    Friend WithEvents lb_nombreproducto As Label
+    Friend WithEvents GroupBox1 As GroupBox
+    Friend WithEvents bt_ver_todos As Button
+    Friend WithEvents bt_buscarnombre As Button
+    Friend WithEvents bt_buscarcodigo As Button
+    Friend WithEvents txt_nombreproducto As TextBox
+    Friend WithEvents txt_codigoproducto As TextBox
+    Friend WithEvents Label3 As Label
+    Friend WithEvents Label2 As Label
+    Friend WithEvents grid_productos As DataGridView
+    Friend WithEvents fr_horizontal As Panel
+    Friend WithEvents lb_titulogrid As Label
+    Friend WithEvents Codigo As DataGridViewTextBoxColumn
+    Friend WithEvents Nombre_Producto As DataGridViewTextBoxColumn
+    Friend WithEvents Talla As DataGridViewTextBoxColumn
+    Friend WithEvents Color As DataGridViewTextBoxColumn
+    Friend WithEvents PVP As DataGridViewTextBoxColumn
+    Friend WithEvents CodigoInterno As DataGridViewTextBoxColumn
+    Friend WithEvents panelEtiquetas As PanelTactil
+    Friend WithEvents lblNomEtiqueta As Label
+    Friend WithEvents frImprimirAPartir As Panel
+    Friend WithEvents txt_empezar As TextBox
+    Friend WithEvents Label5 As Label
+    Friend WithEvents Label1 As Label
+    Friend WithEvents codigo_sel_2 As DataGridViewTextBoxColumn
+    Friend WithEvents nombre_sel_2 As DataGridViewTextBoxColumn
+    Friend WithEvents talla_sel_2 As DataGridViewTextBoxColumn
+    Friend WithEvents color_sel_2 As DataGridViewTextBoxColumn
+    Friend WithEvents pvp_sel_2 As DataGridViewTextBoxColumn
+    Friend WithEvents cantidad_sel_2 As DataGridViewTextBoxColumn
+    Friend WithEvents CodigoPrograma_2 As DataGridViewTextBoxColumn
+    Friend WithEvents Borrar As DataGridViewImageColumn
+    Friend WithEvents Label6 As Label
+    Friend WithEvents codigo_sel As DataGridViewTextBoxColumn
+    Friend WithEvents nombre_sel As DataGridViewTextBoxColumn
+    Friend WithEvents talla_sel As DataGridViewTextBoxColumn
+    Friend WithEvents color_sel As DataGridViewTextBoxColumn
+    Friend WithEvents pvp_sel As DataGridViewTextBoxColumn
+    Friend WithEvents cantidad_sel As DataGridViewTextBoxColumn
+    Friend WithEvents CodigoPrograma As DataGridViewTextBoxColumn
+End Class
