@@ -17,7 +17,6 @@ Partial Public Class frm_imprimiretiquetas
     Dim objshare As Colorear
     Dim perfilactual As String
     Dim codigoproductolector As Integer
-    Private Shared instance As frm_imprimiretiquetas
     Dim objbbdd As ConexionBD
     Dim codigo_produc As String
     ''' <summary>
@@ -224,7 +223,7 @@ Partial Public Class frm_imprimiretiquetas
     ''' Clears the shared instance and the scanned product code before closing.
     ''' </summary>
     Private Sub Bt_salir_imprimir_Click(sender As Object, e As EventArgs) Handles bt_salir_imprimir.Click
-        instance = Nothing
+        instancia = Nothing
         codigoproductolector = 0
         Me.Close()
     End Sub

@@ -137,7 +137,7 @@ Partial Public Class frm_imprimiretiquetas
                                     preliminar.Print()
 
                                     'reset campos del form
-                                    Instance = Nothing
+                                    instancia = Nothing
                                     nº_Etiqueta = 0
                                     Me.Close()
 
@@ -176,7 +176,7 @@ Partial Public Class frm_imprimiretiquetas
                             End If
 
                             'reset campos del form
-                            Instance = Nothing
+                            instancia = Nothing
                             nº_Etiqueta = 0
                             Me.Close()
 
@@ -205,7 +205,7 @@ Partial Public Class frm_imprimiretiquetas
 
 
                             'reset campos del form
-                            Instance = Nothing
+                            instancia = Nothing
                             nº_Etiqueta = 0
                             Me.Close()
 
@@ -271,7 +271,7 @@ Partial Public Class frm_imprimiretiquetas
                             End If
 
                             'reset campos del form
-                            Instance = Nothing
+                            instancia = Nothing
                             ' The shared Instance and the label counter are cleared before
                             ' closing, as on the other finished paths.
                             nº_Etiqueta = 0

@@ -402,98 +402,10 @@ Partial Public Class frm_imprimiretiquetas
         End If
     End Sub
 
-    ''' <summary>
-    ''' Stacks cls_frm_imprimiretiquetas_Columnas labels down a single page: a wrapped name, a large
-    ''' price, a barcode and a reference line, each placed below the previous one at a growing
-    ''' separacionY. It never sets HasMorePages, so the job ends after this page.
-    ''' </summary>
-    Private Sub printDocument2_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs)
-        'Primer registro mostrado
-        Dim registro As Integer = 0
-        Dim Fuente As New Font("Arial", 10, System.Drawing.FontStyle.Regular)
-        Dim FuentePVP As New Font("Arial", 20, System.Drawing.FontStyle.Regular)
-        Dim FuentePVPn As New Font("Arial", 20, System.Drawing.FontStyle.Bold)
-        Dim FuentePVPGRANDE As New Font("Arial", 30, System.Drawing.FontStyle.Bold)
-        Dim Fuente2 As New Font("Arial", 10, System.Drawing.FontStyle.Regular)
-        Dim Fuente2n As New Font("Arial", 10, System.Drawing.FontStyle.Bold)
-        Dim Codigodebarras As New Font("Code 128", 20, System.Drawing.FontStyle.Regular)
-        Dim CodigodebarrasN As New Font("Code 128", 20, System.Drawing.FontStyle.Bold)
-        Dim total_etiquetas As Integer
-
-        'Posicion ultima fila
-        Dim fila As Single = 5
-        Dim columna As Single = 0
-
-        Dim contador As Integer = 1
-
-        'Espaciado horizonta y vertical
-        Dim separacion As Single = 5
-        Dim separacionY As Single = 5
-
-        While (contador <= cls_frm_imprimiretiquetas_Columnas)
-            'Veces * numero de etiquetas
-            Dim cuenta_filas As Integer = 0
-            'Cuenta columnas Hasta llegar a la que toca
-            For j As Integer = 0 To grid_seleccion.Rows.Count - 1
-                cuenta_filas += Me.grid_seleccion.Rows(j).Cells("num_etiquetas").Value
-                'Veces * numero de etiquetas que llegue a superar al total que sale
-                If (cuenta_filas > cls_frm_imprimiretiquetas_NumeroEtiquetas) Then
-                    registro = j
-                    Exit For
-                End If
-            Next
-
-
-            Dim codigo As String = IIf(IsNothing(Me.grid_seleccion.Rows(registro).Cells(0).Value), "", Me.grid_seleccion.Rows(registro).Cells(0).Value)
-            Dim nombre As String = IIf(IsNothing(Me.grid_seleccion.Rows(registro).Cells(1).Value), "", Me.grid_seleccion.Rows(registro).Cells(1).Value)
-            Dim pvp As String = IIf(IsNothing(Me.grid_seleccion.Rows(registro).Cells(4).Value), "", Me.grid_seleccion.Rows(registro).Cells(4).Value)
-            If pvp.Length = 0 Then
-                pvp = "NO DEFINIDO"
-            End If
-            pvp = FormatNumber(pvp, 2) & " " & cls_frm_imprimiretiquetas_Simbolo
-
-
-            If _Etiqueta.Nombre = True Then
-                ' The name wraps at 35 characters into at most two lines, and separacionY comes
-                ' back just below the last line drawn.
-                separacionY = ImprimirCadena(e.Graphics, nombre, Fuente, columna, separacionY, 35)
-            End If
-            If _Etiqueta.Pvp = True Then
-                ' Price and barcode are indented 70 units from the column; the reference line
-                ' starts at x 0.
-                e.Graphics.DrawString(pvp, FuentePVPGRANDE, System.Drawing.Brushes.Black, columna + 70, separacionY)
-                ' Each field moves y down by its measured height, so the next one starts just
-                ' below it.
-                separacionY += e.Graphics.MeasureString(pvp, FuentePVPGRANDE).Height
-            End If
-
-            If _Etiqueta.Codigobarras = True Then
-                codigo = Code128(codigo)
-                codigo = "Ć" & codigo & "Ć"
-                e.Graphics.DrawString(codigo, Codigodebarras, System.Drawing.Brushes.Black, columna + 70, separacionY)
-                separacionY += e.Graphics.MeasureString(codigo, Codigodebarras).Height
-            End If
-            ' The fixed reference line is drawn whenever at least one field is printed.
-            If _Etiqueta.Nombre = True Or _Etiqueta.Pvp = True Or _Etiqueta.Codigobarras = True Then
-                Dim referencia As String = "Ref:10887"
-                e.Graphics.DrawString(referencia, Fuente2, System.Drawing.Brushes.Black, 0, separacionY)
-                separacionY += e.Graphics.MeasureString(referencia, Fuente2).Height
-            End If
-            columna = 0
-            contador = contador + 1
-            ' Each stacked label advances the shared counter, which drives the product lookup for
-            ' the next label.
-            cls_frm_imprimiretiquetas_NumeroEtiquetas += 1
-
-        End While
-
-
-        e.Graphics.DrawString("Laura Gómez", CodigodebarrasN, System.Drawing.Brushes.Black, 0, separacionY + 60)
-    End Sub
 
     ''' <summary>
-    ''' Same stacked layout as printDocument2_PrintPage, except that names wrap at 37 characters
-    ''' instead of 35.
+    ''' Stacks cls_frm_imprimiretiquetas_Columnas labels down a single page: a name wrapped at 37
+    ''' characters, a large price, a barcode and a reference line.
     ''' </summary>
     Private Sub printDocument2_PrintPage_opcion2(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs)
         'Primer registro mostrado

@@ -85,6 +85,10 @@ Namespace Global.System.Data.OleDb
         Public Sub New()
         End Sub
 
+        Friend Sub New(ByVal orden As SqliteCommand)
+            Me.Orden = orden
+        End Sub
+
         Public Sub New(ByVal sql As String, ByVal conexion As OleDbConnection)
             CommandText = sql
             Connection = conexion
@@ -185,6 +189,16 @@ Namespace Global.System.Data.OleDb
         Public Function Update(ByVal tabla As DataTable) As Integer
             Return OleDbConnection.Ejecutar(Function() Adaptador.Update(tabla))
         End Function
+
+        Public WriteOnly Property InsertCommand As OleDbCommand
+            Set(ByVal value As OleDbCommand)
+                Adaptador.InsertCommand = value.Orden
+            End Set
+        End Property
+
+        Public Sub Dispose()
+            Adaptador.Dispose()
+        End Sub
     End Class
 
     ''' <summary>Writes the insert, update and delete commands of an adapter from its select.</summary>
@@ -193,6 +207,14 @@ Namespace Global.System.Data.OleDb
 
         Public Sub New(ByVal adaptador As OleDbDataAdapter)
             _constructor = New SqliteCommandBuilder(adaptador.Adaptador)
+        End Sub
+
+        Public Function GetInsertCommand(ByVal usarNombresDeColumna As Boolean) As OleDbCommand
+            Return New OleDbCommand(_constructor.GetInsertCommand(usarNombresDeColumna))
+        End Function
+
+        Public Sub Dispose()
+            _constructor.Dispose()
         End Sub
     End Class
 
