@@ -122,7 +122,6 @@ Partial Public Class frmDiseñoFolio
         Me.restriccionPaso = False
 
 
-        Me.AbroConnPrincipal()
         ' The key passed to Colorear is the assembly name, a space and the full type name.
         Me.colores = New Colorear(conexion, Me.disco, Me.procesador, System.Reflection.Assembly.GetExecutingAssembly().GetName().Name + " " + Me.GetType.ToString)
         Me.restriccionPaso = True
@@ -240,5 +239,20 @@ Partial Public Class frmDiseñoFolio
     Private img As String = ""
     Private anchoMaximoReducido As Integer = 38
     Private cadenaConexion As String
+    Private ConBase As ConexionBD
+    Private bolmostraravisomigracion As Boolean
+    Private strTextoMigracion As String = ""
+    Private objPrintDocDiseno As Printing.PrintDocument
+    Private _bd_local As String = fcr_bd_folio
+    Private bd_etiqueta As Object
+    Private extra3 As String = ""
+    Private modo_del As String = ""
+    Private modo_etiqueta As String = ""
+    Private formato_etiqueta As Integer = 1
+    Private margen_vertical As Integer = -1
+    Private n_lineas As Integer
+    Private altura_prod_etiq As Integer
+    Private nombre_impresora As String = ""
+
 
 End Class

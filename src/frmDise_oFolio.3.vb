@@ -80,10 +80,10 @@ Partial Public Class frmDiseñoFolio
     Private Sub frmDiseñoFolio_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' A new connection is built from fileConfiguracion on every load, and it exists before
         ' CargarDatosIniciales runs.
-        ConBase = New ConexionBD(fileConfiguracion)
+        ConBase = New ConexionBD(conexion)
 
 
-        fr_horizontal.BackColor = config.ObtenerColor_Barras
+        fr_horizontal.BackColor = colores.ObtenerColor_Barras
 
 
         CargarDatosIniciales()

@@ -29,7 +29,7 @@ Partial Public Class frmDiseñoFolio
 
         ' Only a row whose ETIQUETA_DISE_PREDETERMINADO equals -1 matches. If no row matches, Read
         ' returns False, and margen_vertical and formato_etiqueta keep whatever they already held.
-        dt1 = ConsultaBD_DataTableReader("SELECT tiqueta_dise_margenvertical,TIQUETA_DISE_FORMATO From reimp_etiquetas_disenos where tiqueta_dise_codigo=" & codigo_diseño & " and ETIQUETA_DISE_PREDETERMINADO=-1")
+        dt1 = _conexion.ConsultaBD_DataTableReader("SELECT tiqueta_dise_margenvertical,TIQUETA_DISE_FORMATO From reimp_etiquetas_disenos where tiqueta_dise_codigo=" & icodLista & " and ETIQUETA_DISE_PREDETERMINADO=-1")
         If dt1.Read Then
             ' A null margin becomes -1 and a null format becomes 1. The format value later goes
             ' into every DatosImpresora built by CargarImpresoras.
@@ -41,7 +41,7 @@ Partial Public Class frmDiseñoFolio
 
 
         ' ced = 0 is the new-design path; any other value is taken as the code of a saved design.
-        If ced = 0 Then
+        If icodLista = 0 Then
 
             ' All five printable fields start switched off. n_lineas is reset because
             ' bt_on_nombre_CambiaValor adds one to it each time the name line is switched on.
@@ -88,7 +88,7 @@ Partial Public Class frmDiseñoFolio
             Group_diseno.Visible = False
             cmdGuardarDiseño.Visible = False
 
-            txt_nombreetiqueta.BackColor = ObtenerColor_Foco
+            txt_nombreetiqueta.BackColor = colores.ObtenerColor_Foco
             txt_nombreetiqueta.Focus()
 
         Else
@@ -207,9 +207,9 @@ Partial Public Class frmDiseñoFolio
         Dim neg, valor As String
 
         Dim dt As DataTableReader
-        dt = ConsultaBD_DataTableReader("select * from REIMP_ETIQUETAS_DISENOS where tiqueta_dise_codigo=" & ced)
+        dt = _conexion.ConsultaBD_DataTableReader("select * from REIMP_ETIQUETAS_DISENOS where tiqueta_dise_codigo=" & icodLista)
 
-        lb_codigoetiqueta.Text = ced
+        lb_codigoetiqueta.Text = icodLista
 
         Do While dt.Read
 
@@ -390,7 +390,7 @@ Partial Public Class frmDiseñoFolio
             objpanel_Imp.TextoBoton = _Printer.ToString
             objpanel_Imp.FuenteTextoBoton = New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold)
             objpanel_Imp.Anchor = AnchorStyles.Top Or AnchorStyles.Bottom Or AnchorStyles.Left Or AnchorStyles.Right
-            objpanel_Imp.ColorMarcoBoton = ObtenerColor_MarcoBoton
+            objpanel_Imp.ColorMarcoBoton = colores.ObtenerColor_MarcoBoton
             objpanel_Imp.MostrarImagen = False
             objpanel_Imp.VisibleLabel = False
 
@@ -444,10 +444,10 @@ Partial Public Class frmDiseñoFolio
     ''' </summary>
     Private Function Color_Boton(cod As Object) As System.Drawing.Color
         Select Case cod
-            Case 0 : Return ObtenerColor_Foco
-            Case 1 : Return ObtenerColor_Foco
-            Case 2 : Return ObtenerColor_Foco
-            Case 3 : Return ObtenerColor_Foco
+            Case 0 : Return colores.ObtenerColor_Foco
+            Case 1 : Return colores.ObtenerColor_Foco
+            Case 2 : Return colores.ObtenerColor_Foco
+            Case 3 : Return colores.ObtenerColor_Foco
         End Select
 
         Return Nothing
@@ -477,7 +477,7 @@ Partial Public Class frmDiseñoFolio
 
         _Sql = "select * from the_FAB_LOOKS_BARCODES where ID_FAB_LOOKS_BARCODES = " & idBarcode & " and RECORD_STATUS is null"
 
-        dt = ConsultaBD_DataTableReader(_Sql)
+        dt = _conexion.ConsultaBD_DataTableReader(_Sql)
 
         If dt.Read Then
             _txt = dt!tiqueta_dise_margenvertical

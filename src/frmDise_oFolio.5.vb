@@ -249,7 +249,7 @@ Partial Public Class frmDiseñoFolio
             ' DialogResult is set to OK both before and after the save, so the caller sees OK once
             ' the form closes.
             Me.DialogResult = Windows.Forms.DialogResult.OK
-            guardar_diseñoetiqueta()
+            cmdGuardarDiseño_Click()
             Me.cmd_modificar.Visible = True
             ' Clearing the shared reference detaches it from this form, and the name box is
             ' emptied before Close runs.

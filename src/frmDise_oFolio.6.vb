@@ -32,7 +32,7 @@ Partial Public Class frmDiseñoFolio
         Dim consulta As DataTableReader
 
         ' Only the first row of the reader is examined.
-        consulta = ConsultaBD_DataTableReader(extra4)
+        consulta = _conexion.ConsultaBD_DataTableReader(extra4)
 
 
         ' No row, or a null codigoetiquetas, both leave extra5 at 0, so the first label gets code
@@ -55,7 +55,7 @@ Partial Public Class frmDiseñoFolio
             Dim Tabla As New DataTable
             ' The id_e=0 filter is there to load the table's columns so NewRow has the right
             ' schema, and the command builder derives its INSERT from this select.
-            Dim Adaptador As New OleDb.OleDbDataAdapter("select * from CODIGO_BARRAS where id_e=0", _conexion)
+            Dim Adaptador As New OleDb.OleDbDataAdapter("select * from CODIGO_BARRAS where id_e=0", conexion)
             Dim Constructor As New OleDb.OleDbCommandBuilder(Adaptador)
             ' Passing True makes the generated parameter names follow the column names.
             Adaptador.InsertCommand = Constructor.GetInsertCommand(True)
@@ -237,7 +237,7 @@ Partial Public Class frmDiseñoFolio
             Adaptador.Dispose()
             ' GrabacionBD runs only after the adapter insert has succeeded, since an exception
             ' from Update skips it.
-            GrabacionBD(ffo_GrabaFolio)
+            _conexion.GrabacionBD(ffo_GrabaFolio)
 
             cmdGuardarDiseño.Visible = False
         ElseIf _bd_local = fcr_bd_etiqueta Then 'en access grabemos
@@ -365,7 +365,7 @@ Partial Public Class frmDiseñoFolio
             ' The row to update is identified by Val of lb_codigoetiqueta wrapped between
             ' fcr_delante_parentesis and fcr_comilla_dobles_parenteis, so non-numeric text there
             ' targets code 0; _codigo_etiqueta is not used in this branch.
-            Update_BD_Local(fcr_update_etiquetas, _sentencia, "", False, fcr_delante_parentesis & Val(lb_codigoetiqueta.Text) & fcr_comilla_dobles_parenteis, False, "", "", "", -1)
+            _conexion.Update_BD_Local(fcr_update_etiquetas, _sentencia, "", False, fcr_delante_parentesis & Val(lb_codigoetiqueta.Text) & fcr_comilla_dobles_parenteis, False, "", "", "", -1)
 
         End If
 

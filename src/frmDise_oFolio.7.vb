@@ -341,7 +341,7 @@ Partial Public Class frmDiseñoFolio
     ''' button shown.
     ''' </summary>
     Private Sub cmd_modificar_Click(sender As Object, e As EventArgs) Handles cmd_modificar.Click
-        Habilitar_botones()
+        ActivarControles()
         cmd_modificar.Visible = False
         cmdGuardarDiseño.Visible = True
         tipo_etiqueta = "Rectangular"

@@ -23,25 +23,24 @@ Partial Public Class frm_imprimiretiquetas
 
     Public Sub lanzarPrincipal()
         bCarga_Inicial_Finalizada = False
-        AbroConexion()
-        color = New Colorear(dtConexionBD, cUsuario, cDatosConfiguracion, Reflection.Assembly.GetExecutingAssembly.GetName.Name +
+        Colores = New Colorear(conexion, strdisco, strproc, Reflection.Assembly.GetExecutingAssembly.GetName.Name +
             My.Resources.span + Me.GetType.ToString)
         bCarga_Inicial_Finalizada = True
-        color.ColorearFormulario(Me)
-        cr.CambiarTamaño(Me, Me.Width, Me.Height,
+        Colores.ColorearFormulario(Me)
+        Redimensionar.CambiarTamaño(Me, Me.Width, Me.Height,
                         Screen.PrimaryScreen.WorkingArea.Width, Screen.PrimaryScreen.WorkingArea.Height, True)
         ' Read after CambiarTamaño, so the stored size is the one already fitted to the primary
         ' screen's working area.
         dAnchoInicial = Me.Width
         dAltoInicial = Me.Height
-        bRestriccionModificacion = color.ObtenerRestriccionModificar(Me.Name)
+        bRestriccionModificacion = Colores.ObtenerRestriccionModificar(Me.Name)
     End Sub
     Private Sub TraducirFormulario()
         ' Translation is skipped when the language matches the default Spanish resource value.
-        If cIdioma <> My.Resources.PREDETERMINADO_SPA Then
+        If idiomaTraduccion <> My.Resources.PREDETERMINADO_SPA Then
             bCarga_Inicial_Finalizada = False
             Me.idioma = New Idiomas
-            idioma.TraducirFormulario(dtConexionBD, Me)
+            idioma.TraducirFormulario(conexion, Me)
             bCarga_Inicial_Finalizada = True
         End If
     End Sub
@@ -57,11 +56,11 @@ Partial Public Class frm_imprimiretiquetas
     Public Function obtenerNombreBD() As String
         Dim nombreBaseDatos As String = ""
         ' Keeps the data source's file name up to its first OPCION_PUNTO separator.
-        nombreBaseDatos = Split(Path.GetFileName(dtConexionBD.DataSource), My.Resources.OPCION_PUNTO)(0)
+        nombreBaseDatos = Split(Path.GetFileName(conexion.DataSource), My.Resources.OPCION_PUNTO)(0)
         ' If the lower-cased connection string contains either path resource, the connection's
         ' Database property replaces the file-derived name.
-        If LCase(dtConexionBD.ConnectionString).Contains(My.Resources.strRUTA_BBDD) Or LCase(dtConexionBD.ConnectionString).Contains(My.Resources.strMDB_BBDD) Then
-            nombreBaseDatos = dtConexionBD.Database
+        If LCase(conexion.ConnectionString).Contains(My.Resources.strRUTA_BBDD) Or LCase(conexion.ConnectionString).Contains(My.Resources.strMDB_BBDD) Then
+            nombreBaseDatos = conexion.Database
         End If
 
         ' Returned in upper case, and an empty name stays empty.

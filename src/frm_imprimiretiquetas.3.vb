@@ -199,7 +199,7 @@ Partial Public Class frm_imprimiretiquetas
         idact = idseccionPc
 
         lblNomEtiqueta.Text = idseccion_clicked.TextoBoton
-        seleccionarFormatoImprimir(idseccionPc)
+        cargaretiquetasaimprimir(idseccionPc)
     End Sub
     ''' <summary>
     ''' Only values 0 to 3 reach this function because the caller uses Mod 4; any other value would

@@ -67,7 +67,7 @@ Partial Public Class frm_imprimiretiquetas
 
                 Dim DR_Kardex As System.Data.DataTableReader
 
-                DR_Kardex = consultarbasedato.ConsultaBD_DataTableReader(consulta_kardex)
+                DR_Kardex = ConexionBD.ConsultaBD_DataTableReader(consulta_kardex)
 
                 ' Only the first matching entry is read; when there is none, the flag stays False
                 ' and the second kardex lookup runs.
@@ -99,7 +99,7 @@ Partial Public Class frm_imprimiretiquetas
 
                             Dim dr_kardex_documento As System.Data.DataTableReader
 
-                            dr_kardex_documento = consultarbasedato.ConsultaBD_DataTableReader(consulta_kardex_documento)
+                            dr_kardex_documento = ConexionBD.ConsultaBD_DataTableReader(consulta_kardex_documento)
 
                             ' One grid row is added per document line; a document with no active
                             ' lines adds nothing.
@@ -223,7 +223,7 @@ Partial Public Class frm_imprimiretiquetas
 
                 Dim DR_Kardex_2 As System.Data.DataTableReader
 
-                DR_Kardex_2 = consultarbasedato.ConsultaBD_DataTableReader(consulta_kardex_2)
+                DR_Kardex_2 = ConexionBD.ConsultaBD_DataTableReader(consulta_kardex_2)
 
                 If DR_Kardex_2.Read = True Then ' datareader esta leyendo datos
 
@@ -248,7 +248,7 @@ Partial Public Class frm_imprimiretiquetas
 
                             Dim dr_kardex_documento_2 As System.Data.DataTableReader
 
-                            dr_kardex_documento_2 = consultarbasedato.ConsultaBD_DataTableReader(consulta_kardex_documento_2)
+                            dr_kardex_documento_2 = ConexionBD.ConsultaBD_DataTableReader(consulta_kardex_documento_2)
 
                             While dr_kardex_documento_2.Read = True
 
@@ -385,7 +385,7 @@ Partial Public Class frm_imprimiretiquetas
 
             Dim DR_producto As System.Data.DataTableReader
 
-            DR_producto = consultarbasedato.ConsultaBD_DataTableReader(consulta_producto)
+            DR_producto = ConexionBD.ConsultaBD_DataTableReader(consulta_producto)
 
             ' Unlike the kardex lookups, every matching product is read, so one code matching
             ' several products adds several rows.
@@ -411,7 +411,7 @@ Partial Public Class frm_imprimiretiquetas
 
                         Dim dr_producto_documento As System.Data.DataTableReader
 
-                        dr_producto_documento = consultarbasedato.ConsultaBD_DataTableReader(consulta_producto_documento)
+                        dr_producto_documento = ConexionBD.ConsultaBD_DataTableReader(consulta_producto_documento)
 
                         While dr_producto_documento.Read = True
 
@@ -524,5 +524,10 @@ Partial Public Class frm_imprimiretiquetas
         End If
 
     End Sub
+
+    ''' <summary>A document number found in the kardex is taken when it is neither empty nor 0.</summary>
+    Private Function validardocumento(ByVal documento As String) As Boolean
+        Return documento <> "" And documento <> "0"
+    End Function
 
 End Class

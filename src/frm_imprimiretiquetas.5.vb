@@ -386,4 +386,11 @@ Partial Public Class frm_imprimiretiquetas
         Next
 
     End Sub
+    ''' <summary>A product is scannable when productosescaneables holds a container of it.</summary>
+    Private Function esproductoescaneable(ByVal codigo As String) As Boolean
+        Dim orden As New OleDb.OleDbCommand("SELECT COUNT(*) FROM productosescaneables WHERE id_producto = ?", conexion)
+        orden.Parameters.AddWithValue("id_producto", codigo)
+        Return CInt(orden.ExecuteScalar()) > 0
+    End Function
+
 End Class

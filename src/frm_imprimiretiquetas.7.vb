@@ -124,11 +124,11 @@ Partial Public Class frm_imprimiretiquetas
 
                                     'segun columnas y filas de la plantilla
                                     If Cetiqueta.columnas = 4 And Cetiqueta.filas = 12 Then
-                                        AddHandler preliminar.PrintPage, AddressOf PrintDocument1_PrintPage1
+                                        AddHandler preliminar.PrintPage, AddressOf pd_imprimirproducto2renglones
                                     ElseIf Cetiqueta.columnas = 5 And Cetiqueta.filas = 12 Then
                                         AddHandler preliminar.PrintPage, AddressOf PrintDocument2_PrintPage
                                     ElseIf Cetiqueta.columnas = 6 And Cetiqueta.filas = 20 Then
-                                        AddHandler preliminar.PrintPage, AddressOf PrintDocument3_PrintPage
+                                        AddHandler preliminar.PrintPage, AddressOf PrintDocument1_PrintPage
                                     End If
 
                                     ' Print runs the page handler for every page before it
@@ -165,7 +165,7 @@ Partial Public Class frm_imprimiretiquetas
                             Dim visPreseleccion As New PrintDocument
                             visPreseleccion.PrinterSettings.PrinterName = Cetiqueta.impresora
 
-                            AddHandler visPreseleccion.PrintPage, AddressOf PrintDocument4_PrintPage
+                            AddHandler visPreseleccion.PrintPage, AddressOf printDocument2_PrintPage_opcion2
                             visPreseleccion.Print()
 
                             'si hay secuencia de corte se la aplicamos siempre, sino nos da igual
@@ -195,7 +195,7 @@ Partial Public Class frm_imprimiretiquetas
 
                             ' Same flow as the previous ticket path, but pages are drawn by
                             ' PrintDocument5_PrintPage.
-                            AddHandler doblePreseleccion.PrintPage, AddressOf PrintDocument5_PrintPage
+                            AddHandler doblePreseleccion.PrintPage, AddressOf pd_imprimirproducto2renglones
                             doblePreseleccion.Print()
 
                             'si hay secuencia de corte se la aplicamos siempre, sino nos da igual
@@ -253,9 +253,9 @@ Partial Public Class frm_imprimiretiquetas
                             If Cetiqueta.columnas = 2 Then
                                 ' Two-column templates use PrintDocument6_PrintPage; every other
                                 ' column count uses PrintDocument7_PrintPage.
-                                AddHandler etiquetasnormal.PrintPage, AddressOf PrintDocument6_PrintPage
+                                AddHandler etiquetasnormal.PrintPage, AddressOf imprimeretiquetaspequenias_pagina
                             Else
-                                AddHandler etiquetasnormal.PrintPage, AddressOf PrintDocument7_PrintPage
+                                AddHandler etiquetasnormal.PrintPage, AddressOf imprimeretiquetasgrandes_pagina
                             End If
 
                             etiquetasnormal.Print()

@@ -53,6 +53,9 @@ Partial Public Class frm_imprimiretiquetas
     Friend WithEvents LocucionVoz1 As LocucionVoz.LocucionVoz
 
     Dim ConexionBD As ConexionBD
+    Dim identificador_empresa As String = ""
+    Dim codigo_buscar As String = ""
+    Dim kardex_documento As String = ""
     Dim dsEtiquetas As New DataSet()
     Dim hayCambios As Boolean = False
     Dim codigoSeleccionado As String = ""
@@ -122,7 +125,7 @@ Partial Public Class frm_imprimiretiquetas
         AbroConexionInformes()
         Me.nombrebd = obtenerNombreBD()
         Me.lanzarPrincipal()
-        Me.cargo_idiomas()
+        Me.TraducirFormulario()
         ' This assignment comes after cargo_idiomas, so the form always ends construction with
         ' Codigoidioma at -1, whatever that call did.
         Me.Codigoidioma = -1
@@ -162,7 +165,7 @@ Partial Public Class frm_imprimiretiquetas
         Me.lanzarPrincipal()
         ' Unlike the other constructor, this one never sets Codigoidioma, so it keeps the Long
         ' default of 0.
-        Me.cargo_idiomas()
+        Me.TraducirFormulario()
         If LCase(ConexionBD._conexion.ConnectionString).Contains("Catalogo_de_articulos") Or
            LCase(ConexionBD._conexion.ConnectionString).Contains("Catalogo_de_compras") Then
             esCatalogoDeArticulos = True

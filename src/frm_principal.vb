@@ -270,7 +270,7 @@ Public Class frm_principal
             texto = IIf(IsDBNull(oDataTableReader("Nombre")), "", oDataTableReader("Nombre"))
             fechaEtiqueta = CDate(oDataTableReader("FechaActualización"))
             ' Formatting to "dd/MM/yyyy" and parsing back leaves only the date part, with no time.
-            fechaEtiqueta = CDate(Format(fechaEtiqueta.ToString("dd/MM/yyyy"), "dd/MM/yyyy"))
+            fechaEtiqueta = CDate(Format(fechaEtiqueta, "dd/MM/yyyy"))
             'Grabo la linea en la fila Num_filas
             Num_filas = Me.grid_etiquetas.RowCount
             Tipo = IIf(IsDBNull(oDataTableReader("DiseñoVigente")), "", oDataTableReader("DiseñoVigente"))
