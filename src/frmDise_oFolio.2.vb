@@ -31,7 +31,7 @@ Partial Public Class frmDiseñoFolio
     Private _moduloTitularAforo As Boolean = False
 
     Public Sub New(conexion As OleDbConnection, disco As String, proc As String, tamaño As Redimensionar, idiomaTrad As String, codigolista As Integer)
-
+        InitializeComponent()
         Me.conexion = conexion
         ' Wraps the same connection in ConexionBD, and the mode check below reads the connection
         ' string through this wrapper.
@@ -67,6 +67,7 @@ Partial Public Class frmDiseñoFolio
     End Sub
 
     Public Sub New()
+        InitializeComponent()
         ' Fills disco and procesador through ByRef from the local reports database. Both stay
         ' empty if the query returns no row.
         Me.ObtenerDisco_Procesador(Me.disco, Me.procesador)

@@ -15,7 +15,7 @@ Partial Public Class frm_imprimiretiquetas
     ''' </summary>
     Dim cn As OleDbConnection
     Dim objshare As Colorear
-    Dim perfilactual As String
+    Dim perfilactual As String = ""
     Dim codigoproductolector As Integer
     Dim objbbdd As ConexionBD
     Dim codigo_produc As String
@@ -39,7 +39,7 @@ Partial Public Class frm_imprimiretiquetas
     ''' column 1 gets 199.5, which the assignment rounds to an integer.
     ''' </summary>
     Private Sub frm_imprimiretiquetas_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        objbbdd = New ConexionBD(cn)
+        objbbdd = New ConexionBD(conexion)
         grid_productos.Columns(0).Width = grid_productos.Width * 20 / 100
         grid_productos.Columns(1).Width = grid_productos.Width * 39.9 / 100
         grid_productos.Columns(2).Width = grid_productos.Width * 10 / 100
@@ -51,8 +51,8 @@ Partial Public Class frm_imprimiretiquetas
         grid_seleccion.Columns(3).Width = grid_seleccion.Width * 10 / 100
         grid_seleccion.Columns(4).Width = grid_seleccion.Width * 20 / 100
         grid_seleccion.Columns(5).Width = grid_seleccion.Width * 10 / 100
-        ' Gives column 6 a near-zero share, so it takes almost no space.
-        grid_seleccion.Columns(6).Width = grid_seleccion.Width * 0.01 / 100
+        ' Gives column 6 its minimum width, so it takes almost no space.
+        grid_seleccion.Columns(6).Width = grid_seleccion.Columns(6).MinimumWidth
         '
         If perfilactual.Contains("2") Or perfilactual.Contains("5") Or perfilactual.Contains("23") Or perfilactual.Contains("6") Then
             grid_productos.Columns(2).Visible = True
@@ -71,9 +71,9 @@ Partial Public Class frm_imprimiretiquetas
         End If
         pantallainicial()
 
-        fr_horizontal.BackColor = objshare.ObtenerColor_Barras
-        GroupBox1.ForeColor = objshare.Obtenercolorletra
-        GroupBox2.ForeColor = objshare.Obtenercolorletra
+        fr_horizontal.BackColor = Colores.ObtenerColor_Barras
+        GroupBox1.ForeColor = Colores.Obtenercolorletra
+        GroupBox2.ForeColor = Colores.Obtenercolorletra
 
     End Sub
     ''' <summary>
@@ -86,7 +86,7 @@ Partial Public Class frm_imprimiretiquetas
         MostrarSeccionesRestaurante()
         lb_nombreproducto.Text = ""
         txt_codigoproducto.Focus()
-        txt_codigoproducto.BackColor = objshare.ObtenerColor_Foco
+        txt_codigoproducto.BackColor = Colores.ObtenerColor_Foco
         txt_cantidadetiquetas.Top = Button1.Top
         lb_cantidad.Left = txt_cantidadetiquetas.Left - lb_cantidad.Width
         lb_cantidad.Top = txt_cantidadetiquetas.Top + txt_cantidadetiquetas.Height / 2
@@ -174,7 +174,7 @@ Partial Public Class frm_imprimiretiquetas
             objpanel_Imp.TextoBoton = formato
             objpanel_Imp.FuenteTextoBoton = New Font("Arial", 9, FontStyle.Bold)
             objpanel_Imp.Anchor = AnchorStyles.Top Or AnchorStyles.Bottom Or AnchorStyles.Left Or AnchorStyles.Right
-            objpanel_Imp.ColorMarcoBoton = objshare.ObtenerColor_MarcoBoton
+            objpanel_Imp.ColorMarcoBoton = Colores.ObtenerColor_MarcoBoton
             objpanel_Imp.Valor = orden
             AddHandler objpanel_Imp.ClickBoton, AddressOf botonseccion_click_imp
             listabotones.Add(objpanel_Imp)
@@ -209,13 +209,13 @@ Partial Public Class frm_imprimiretiquetas
         determinar_color = Nothing
         Select Case idcat
             Case 0
-                determinar_color = objshare.ObtenerColor_Foco
+                determinar_color = Colores.ObtenerColor_Foco
             Case 1
-                determinar_color = objshare.ObtenerColor_Foco
+                determinar_color = Colores.ObtenerColor_Foco
             Case 2
-                determinar_color = objshare.ObtenerColor_Foco
+                determinar_color = Colores.ObtenerColor_Foco
             Case 3
-                determinar_color = objshare.ObtenerColor_Foco
+                determinar_color = Colores.ObtenerColor_Foco
 
         End Select
     End Function

@@ -68,7 +68,7 @@ Partial Public Class frm_imprimiretiquetas
         ElseIf orden.Contains("nombre de producto") Or orden.Contains("producto") Or orden.Contains("nombre") Then
             sql = "Select id_producto From productos where nombre_producto like '%" & Replace(nombrebuscar, "'", "''") & "%'"
         End If
-        Dim guardar_datos As DataTableReader = conection.ConsultaBD_DataTableReader(sql)
+        Dim guardar_datos As DataTableReader = ConexionBD.ConsultaBD_DataTableReader(sql)
         While guardar_datos.Read
             codigoproducto = guardar_datos("id_producto")
             ' This keyword check adds "barras", which the query choice above does not test, so
@@ -78,7 +78,7 @@ Partial Public Class frm_imprimiretiquetas
                     ' Each scannable product can have several container variants, and each variant
                     ' becomes its own grid row under the same product id in cell 5.
                     Dim sqlescaneable As String = "select id_producto_escaneable from productosescaneables where id_producto = " & codigoproducto
-                    Dim escan As DataTableReader = conection.ConsultaBD_DataTableReader(sqlescaneable)
+                    Dim escan As DataTableReader = ConexionBD.ConsultaBD_DataTableReader(sqlescaneable)
                     While (escan.Read)
 
                         nombre = escan("tamaño_envase")
@@ -139,7 +139,7 @@ Partial Public Class frm_imprimiretiquetas
                 ElseIf orden.Contains("nombre de producto") Or orden.Contains("producto") Or orden.Contains("nombre") Then
                     sqlprecio = "Select count(id_marca) as canti From productoprecio where id_producto =" & codigoproducto & " And precio_producto <> 0"
                 End If
-                Dim contadorpreciomarca As DataTableReader = conection.ConsultaBD_DataTableReader(sqlprecio)
+                Dim contadorpreciomarca As DataTableReader = ConexionBD.ConsultaBD_DataTableReader(sqlprecio)
                 If contadorpreciomarca.Read Then
                     nombre = contadorpreciomarca("nombre_producto")
                     ' Any code or name keyword blanks marca, so cell 0 can then come only from the

@@ -74,7 +74,7 @@ Partial Public Class frm_imprimiretiquetas
 
     Private Sub cargaretiquetasaimprimir(ByVal keyetiqueta As Integer)
         ' The integer ID is joined into the SQL text, e.g. 12 gives a filter of ID_Etiqueta=12.
-        Dim lector As DataTableReader = _ObjetoConexion.ConsultaBD_DataTableReader("SELECT * FROM Etiquetas where ID_Etiqueta=" & keyetiqueta)
+        Dim lector As DataTableReader = ConexionBD.ConsultaBD_DataTableReader("SELECT * FROM Etiquetas where ID_Etiqueta=" & keyetiqueta)
 
         ' Only the first row is read; with no match nothing below runs, and only the reader is
         ' closed.

@@ -530,7 +530,7 @@ Partial Public Class frm_imprimiretiquetas
         ' Reads the articulos row whose Codigo equals _CodigoArticulo, with single quotes doubled
         ' inside the literal. Only the first row returned is used, and when no row matches, both
         ' fields keep their previous values.
-        Dim reader = cls_frm_imprimiretiquetas_conexionbd.ConsultaBD_DataTableReader("SELECT  *  FROM     articulos    WHERE articulos.Codigo =N'" & Replace(_CodigoArticulo, "'", "''") & "'")
+        Dim reader = ConexionBD.ConsultaBD_DataTableReader("SELECT  *  FROM     articulos    WHERE articulos.Codigo =N'" & Replace(_CodigoArticulo, "'", "''") & "'")
         If reader.Read Then
             ' The column name contains a space, so it is read by its exact string.
             secuenciaCorte = IIf(IsDBNull(reader.Item("secuencia corte")), "", reader.Item("secuencia corte"))

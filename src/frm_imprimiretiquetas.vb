@@ -111,6 +111,7 @@ Partial Public Class frm_imprimiretiquetas
         End Get
     End Property
     Public Sub New(conexion As OleDbConnection, disco As String, proc As String, tamaño As Redimensionar, idiomaTrad As String)
+        InitializeComponent()
         Me.conexion = conexion
         ' ConexionBD is constructed from the connection that was passed in, so the
         ' connection-string check below reads whatever that wrapper exposes as _conexion.
@@ -146,7 +147,7 @@ Partial Public Class frm_imprimiretiquetas
     ''' from those.
     ''' </summary>
     Public Sub New()
-
+        InitializeComponent()
         ' The next line builds base_de_datos_local from whatever strdisco and strproc hold once
         ' this call returns.
         Me.ObtenerDisco_Procesador(strdisco, strproc)

@@ -6,3 +6,6 @@ CREATE TABLE ParametrosAplicacion (cAPLICACION TEXT, grupo INTEGER, db TEXT, c1 
 CREATE TABLE usr_rest_bd (USR TEXT, form TEXT, db TEXT, Rest_Text TEXT);
 CREATE TABLE usr_colores (USR TEXT);
 CREATE TABLE Validar (CODREG INTEGER, NEMO TEXT);
+CREATE TABLE Parametros_generales (moneda TEXT);
+CREATE TABLE parametros_hoteleria (moneda_ho TEXT);
+CREATE TABLE families (codigo INTEGER PRIMARY KEY, descripcion TEXT, hostelera TEXT, NIF_EMPRESA TEXT, imagen TEXT, color_letra TEXT, color_fondo TEXT);

@@ -3,6 +3,7 @@
 ' file named by the Data Source of the connection string; a backslash path is read as a path of
 ' this machine. Only the members that the program calls are here.
 Imports Mono.Data.Sqlite
+Imports System.Text.RegularExpressions
 
 Namespace Global.System.Data.OleDb
 
@@ -99,9 +100,16 @@ Namespace Global.System.Data.OleDb
                 Return Orden.CommandText
             End Get
             Set(ByVal value As String)
-                Orden.CommandText = value
+                Orden.CommandText = Dialecto(value)
             End Set
         End Property
+
+        ''' <summary>Jet SQL that SQLite reads otherwise: "SELECT TOP n ..." ends in "LIMIT n", N'text' is 'text'.</summary>
+        Private Shared Function Dialecto(ByVal sql As String) As String
+            Dim tope As Match = Regex.Match(sql, "^\s*select\s+top\s+(\d+)\s+", RegexOptions.IgnoreCase)
+            If tope.Success Then sql = "SELECT " & sql.Substring(tope.Length) & " LIMIT " & tope.Groups(1).Value
+            Return Regex.Replace(sql, "(?<=[=\s(,])N'", "'")
+        End Function
 
         Public Property Connection As OleDbConnection
             Get
