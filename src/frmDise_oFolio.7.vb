@@ -18,7 +18,7 @@ Partial Public Class frmDiseñoFolio
     ''' Searched for client markers to decide whether the size and colour toggles, labels and bold
     ''' boxes are shown.
     ''' </summary>
-    Dim path_imagen As String
+    Dim path_imagen As String = ""
     Dim id_etiqueta As Long
 
     ''' <summary>
