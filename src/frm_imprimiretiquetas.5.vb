@@ -319,7 +319,7 @@ Partial Public Class frm_imprimiretiquetas
     ''' Digits are accepted, control characters such as Backspace pass through so the user can edit,
     ''' and every other key is blocked.
     ''' </summary>
-    Private Sub txt_cantidadetiquetas_KeyPress(sender As Object, e As KeyPressEventArgs)
+    Private Sub txt_cantidadetiquetas_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txt_cantidadetiquetas.KeyPress
         If (Char.IsDigit(e.KeyChar)) Then
             e.Handled = False
         ElseIf (Char.IsControl(e.KeyChar)) Then

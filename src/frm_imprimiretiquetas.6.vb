@@ -252,6 +252,7 @@ Partial Public Class frm_imprimiretiquetas
                                           MostrarNombre_Producto, MostrarNombre_Tienda, MostrarInformacioncontacto,
                                           Mostrarunidadeslbs, Mostrarimagen, MostrarLogotienda, Mostrarobservacion, Mostrar_codigobarras, MostrarCostado_Codigobarras, MostrarUnidadmedida,
                                           X, Y, Width_etiqueta, Height_etiqueta, Width_Codigobarras, Heigth_Codigobarras, MarginTop_etiqueta, CantidadRepetircodErrorinstruccion, MarginBotton_etiqueta, CantidadDias_FechaVencimiento, Tamañoletra, Ancho_tirapapel, tipoCodigobarras, Fechaingresoproducto)
+            Cetiqueta = ObjetoEtiqueta
 
 
         End If

@@ -1,0 +1,80 @@
+Imports System.Reflection
+Imports System.Windows.Forms
+
+<TestFixture>
+Public Class ImprimirEtiquetasTests
+
+    Private ventana As frm_imprimiretiquetas
+    Private bd As ConexionBD
+
+    Private Function Control(Of T As Control)(ByVal nombre As String) As T
+        Return ventana.Controls.Find(nombre, True)(0)
+    End Function
+
+    Private Sub Pulsar(ByVal nombre As String)
+        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Control(Of Control)(nombre), {EventArgs.Empty})
+    End Sub
+
+    Private Sub ElegirFila(ByVal fila As Integer)
+        Dim rejilla As DataGridView = Control(Of DataGridView)("grid_productos")
+        rejilla.CurrentCell = rejilla.Rows(fila).Cells(1)
+        GetType(DataGridView).GetMethod("OnCellClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(rejilla, {New DataGridViewCellEventArgs(1, fila)})
+    End Sub
+
+    <SetUp>
+    Public Sub Abrir()
+        BaseDePrueba.Crear("PruebaImprimir")
+        bd = ConexionBD.AbrirConexionXTipoPrograma("PruebaImprimir")
+        bd.GrabacionBD("INSERT INTO pru_barras VALUES (7, 'Camisa', '8412345678905', 'A1')")
+        bd.GrabacionBD("INSERT INTO pru_barras VALUES (9, 'Pantalón', '8400000000017', 'A2')")
+        ventana = New frm_imprimiretiquetas(bd._conexion, "C:", "\Datos", New Redimensionar(bd._conexion, "C:", "\Datos"), "CAS")
+        ventana.Show()
+    End Sub
+
+    <TearDown>
+    Public Sub Cerrar()
+        ventana.Dispose()
+        bd._conexion.Close()
+    End Sub
+
+    <Test>
+    Public Sub DosProductosConSusCantidadesDanUnaEtiquetaPorUnidad()
+        Pulsar("bt_ver_todos")
+        Dim productos As DataGridView = Control(Of DataGridView)("grid_productos")
+        Assert.That(productos.Rows.Cast(Of DataGridViewRow).Select(Function(f) f.Cells(1).Value).ToArray(), Iz.EqualTo({"Camisa", "Pantalón"}))
+
+        ElegirFila(0)
+        Control(Of TextBox)("txt_cantidadetiquetas").Text = "3"
+        Pulsar("bt_confirmarcantidad")
+        Pulsar("bt_ver_todos")
+        ElegirFila(1)
+        Control(Of TextBox)("txt_cantidadetiquetas").Text = "2"
+        Pulsar("bt_confirmarcantidad")
+
+        Dim seleccion As DataGridView = Control(Of DataGridView)("grid_seleccion")
+        Assert.That(seleccion.Rows.Cast(Of DataGridViewRow).Select(Function(f) f.Cells(0).Value & "x" & f.Cells(5).Value).ToArray(), Iz.EqualTo({"8412345678905x3", "8400000000017x2"}))
+        Dim etiquetas As DataGridView = Control(Of DataGridView)("grid_seleccion_2")
+        Assert.That(etiquetas.Rows.Cast(Of DataGridViewRow).Select(Function(f) f.Cells(1).Value).ToArray(), Iz.EqualTo({"Camisa", "Camisa", "Camisa", "Pantalón", "Pantalón"}))
+    End Sub
+
+    <Test>
+    Public Sub CantidadCeroOVaciaNoAnadeEtiquetasYLaCantidadSoloAdmiteCifras()
+        Pulsar("bt_buscarnombre")
+        ElegirFila(0)
+        Dim cantidad As TextBox = Control(Of TextBox)("txt_cantidadetiquetas")
+        Pulsar("bt_confirmarcantidad")
+        Assert.That(Control(Of DataGridView)("grid_seleccion").Rows.Count, Iz.EqualTo(0))
+
+        cantidad.Text = "0"
+        Pulsar("bt_confirmarcantidad")
+        Assert.That(Control(Of DataGridView)("grid_seleccion").Rows.Count, Iz.EqualTo(1))
+        Assert.That(Control(Of DataGridView)("grid_seleccion_2").Rows.Count, Iz.EqualTo(0))
+
+        Dim letra As New KeyPressEventArgs("a"c)
+        GetType(Control).GetMethod("OnKeyPress", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(cantidad, {letra})
+        Dim cifra As New KeyPressEventArgs("4"c)
+        GetType(Control).GetMethod("OnKeyPress", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(cantidad, {cifra})
+        Assert.That({letra.Handled, cifra.Handled}, Iz.EqualTo({True, False}))
+    End Sub
+
+End Class
