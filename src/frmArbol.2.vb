@@ -30,11 +30,11 @@ Partial Public Class frmArbol
     End Property
 
     Public Sub lanzarPrincipal()
-        inicializarArbol()
-        colorFormulario.ColorearFormulario(Me)
+        InitializeComponent()
+        _coloreado.ColorearFormulario(Me)
 
         'llamo a la función que redimensiona el formulario.
-        tamañoFormulario.CambiarTamaño(Me, Me.Width, Me.Height, Screen.PrimaryScreen.WorkingArea.Width, Screen.PrimaryScreen.WorkingArea.Height, True)
+        _reTamaño.CambiarTamaño(Me, Me.Width, Me.Height, Screen.PrimaryScreen.WorkingArea.Width, Screen.PrimaryScreen.WorkingArea.Height, True)
     End Sub
 
     ''' <summary>
@@ -77,7 +77,7 @@ Partial Public Class frmArbol
 
     Private Sub inicializarTraduccion()
         ' The form is left untranslated when the language code is ESP.
-        If idiomaTrad <> "ESP" Then
+        If _idiomaTrad <> "ESP" Then
             idiomas = New Idiomas
             idiomas.TraducirFormulario(Me.conexion, Me)
         End If

@@ -12,7 +12,7 @@ Partial Public Class frmArbol
     ''' <summary>
     ''' Opening question text; it must be set before Load runs, because Load calls ToLower on it.
     ''' </summary>
-    Private _preguntaInicial As String
+    Private _preguntaInicial As String = ""
     ''' <summary>
     ''' Language code set in Load: 2 to 5 when a keyword matches, 1 otherwise.
     ''' </summary>

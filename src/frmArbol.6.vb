@@ -379,4 +379,35 @@ Partial Public Class frmArbol
         ' The surviving words are joined with the translated separator.
         Return String.Join(ObtenerTextoTraduccion(2888), listaLimpia)
     End Function
+    Private idUsuario As Integer
+    Private idGrupo As Integer
+    Private idSubgrupo As Integer
+
+    ''' <summary>The section of the tree follows the language chosen in Load; the topic is the database in use.</summary>
+    Private Sub ObtenerInicializacion()
+        Donde = idioma
+        tabla = nombreBD
+    End Sub
+
+    Private Sub cargaCaracteristicas_Click(sender As Object, e As EventArgs)
+        PrepararRespuesta()
+        Actualizar_TreeView()
+    End Sub
+
+    ''' <summary>Rebuilds the tree from dsArbol; the selection that follows is not taken as the user's.</summary>
+    Private Sub Actualizar_TreeView()
+        bntOpciones = True
+        trvEnlaces.Nodes.Clear()
+        If dsArbol IsNot Nothing Then LlenarArbol(0, Nothing)
+    End Sub
+
+    ''' <summary>After a search, dsArbol holds the per-user table that BuscarTablaArbol filled.</summary>
+    Private Sub trvEnlaces_EstadoPreguntas()
+        Dim miConexion As OleDbConnection = Nothing
+        If AbrirConexionNuevo(miConexion) Then
+            dsArbol = New DataSet
+            Dim da As New OleDbDataAdapter("SELECT * FROM [ARBOL_" & idUsuario & "]", miConexion)
+            da.Fill(dsArbol, ObtenerTextoTraduccion(14615))
+        End If
+    End Sub
 End Class

@@ -3,7 +3,7 @@
 ' progress bar as rows are read. A second, in-memory path filters and prunes the TreeView nodes by
 ' their Categoria description. An on-screen keyboard writes into whichever search box last had
 ' focus, tracked in txtBuscar1. Timers reveal the answer text one character at a time from
-' caracteres/carac and blink a button. Further buttons open links and start the updater or
+' Textoslocucion/iniciolocucion and blink a button. Further buttons open links and start the updater or
 ' maintenance programs.
 Imports System.IO
 Imports System.Data
@@ -299,7 +299,7 @@ Partial Public Class frmArbol
     End Sub
 
     Private Sub frmArbol_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
-        frmPrincipal = Nothing
+        mi_frm_formularioHijo = Nothing
     End Sub
 
     Private Sub Button3_Click(sender As Object, e As EventArgs) Handles Button3.Click
@@ -331,11 +331,11 @@ Partial Public Class frmArbol
     End Sub
 
     Private Sub tmrLectura_Tick(sender As Object, e As EventArgs) Handles tmrLectura.Tick
-        ' Appends the next character of caracteres on each tick until carac passes the last index,
+        ' Appends the next character of Textoslocucion on each tick until iniciolocucion passes the last index,
         ' then stops the timer. The tick interval therefore sets the reading speed.
-        If carac <= caracteres.Length - 1 Then
-            txtRespuestaTexto.AppendText(caracteres(carac))
-            carac += 1
+        If iniciolocucion <= Textoslocucion.Length - 1 Then
+            txtRespuestaTexto.AppendText(Textoslocucion(iniciolocucion))
+            iniciolocucion += 1
         Else
             tmrLectura.Enabled = False
         End If
@@ -348,10 +348,10 @@ Partial Public Class frmArbol
     Private Sub tmrResalto_Tick(sender As Object, e As EventArgs) Handles tmrResalto.Tick
         ' Alternates Button4 between the highlight color and the normal button color on each tick,
         ' so it blinks. A button that starts in neither color turns to the highlight color first.
-        If Button4.BackColor = Configuracion.ObtenerColor_Resalto Then
-            Button4.BackColor = Configuracion.ObtenercolorFondoBoton
+        If Button4.BackColor = _coloreado.ObtenerColor_Resalto Then
+            Button4.BackColor = _coloreado.ObtenercolorFondoBoton
         Else
-            Button4.BackColor = Configuracion.ObtenerColor_Resalto
+            Button4.BackColor = _coloreado.ObtenerColor_Resalto
         End If
     End Sub
 

@@ -2,7 +2,7 @@
 ' settings the caller supplies, or by opening its own connection. Both constructors end with the
 ' connection, the disco and proc values, a Redimensionar object and a Colorear object set, then
 ' read the database name and call lanzarPrincipal. Fields such as nivelActual, indiceSeleccionado,
-' the reading and highlight positions and nodosEncontrados start at fixed values, so each new form
+' the reading and highlight positions and arrListFilteredNodes start at fixed values, so each new form
 ' begins with no selection, no reading progress and no search hits.
 Imports System.Data
 Imports System.Data.OleDb
@@ -53,7 +53,7 @@ Partial Public Class frmArbol
     Friend WithEvents Button5 As Button
     Friend WithEvents Button6 As Button
     Friend WithEvents Button18 As Button
-    Private dsDatos As DataSet
+    Private dst As DataSet
     Private dtDatos As DataTable
     ''' <summary>
     ''' Public, so code outside the form can read or replace the list of nested Categoria items.
@@ -73,12 +73,12 @@ Partial Public Class frmArbol
     Private posicionResalto As Integer = 0
     Private textoResaltado As String = ""
     Private contadorBarra As Integer = 0
-    Private txtActivo As TextBox
+    Private txtBuscar1 As TextBox
     ''' <summary>
     ''' Created empty with the field, so hits can be added or counted before any search without a
     ''' Nothing check.
     ''' </summary>
-    Private nodosEncontrados As List(Of TreeNode) = New List(Of TreeNode)()
+    Private arrListFilteredNodes As List(Of TreeNode) = New List(Of TreeNode)()
 
     ''' <summary>
     ''' The caller supplies an open connection and the other settings, so nothing here opens or
@@ -101,11 +101,11 @@ Partial Public Class frmArbol
         ' The last argument is the assembly name, a dot, and the form's full type name with its
         ' namespace. Colorear gets the same value from both constructors.
         _coloreado = New Colorear(Me.conexion, Me.disco, Me.proc, System.Reflection.Assembly.GetExecutingAssembly().GetName().Name & "." & Me.GetType().ToString)
-        ' establecerTextosTraducidos runs after lanzarPrincipal, once the main setup has finished.
+        ' inicializarTraduccion runs after lanzarPrincipal, once the main setup has finished.
         ' Only this constructor stores _idiomaTrad, sets _claveBD and calls
-        ' establecerTextosTraducidos.
+        ' inicializarTraduccion.
         lanzarPrincipal()
-        establecerTextosTraducidos()
+        inicializarTraduccion()
 
     End Sub
 
