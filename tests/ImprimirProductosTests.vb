@@ -1,0 +1,31 @@
+Imports System.Reflection
+Imports System.Windows.Forms
+
+<TestFixture>
+Public Class ImprimirProductosTests
+
+    <Test>
+    Public Sub MuestraLosDisenosYLaCantidadSoloAdmiteCifras()
+        BaseDePrueba.Crear("PruebaProducto")
+        Dim bd As ConexionBD = ConexionBD.AbrirConexionXTipoPrograma("PruebaProducto")
+        bd.GrabacionBD("INSERT INTO ARTICULOS (CODIGO, NOMBRE, REFERENCIA, PVP) VALUES (7, 'Camisa', '8412345678905', '19,90')")
+        bd.GrabacionBD("INSERT INTO ETIQUETAS (ID_Etiqueta, CODIGO, NOMBRE, COLUMNAS) VALUES (1, 2, 'Oblea', 2)")
+        bd.GrabacionBD("INSERT INTO ETIQUETAS (ID_Etiqueta, CODIGO, NOMBRE, COLUMNAS) VALUES (2, 1, 'Colgante', 1)")
+        Dim ventana As New frmImprimirProductos(bd._conexion, "C:", "\Datos", New Redimensionar(bd._conexion, "C:", "\Datos"), "CAS", New Drawing.Point(0, 0), New Drawing.Size(800, 600), 7)
+        ventana.Show()
+
+        Dim disenos As ComboBox = ventana.Controls.Find("cmbEtiquetas", True)(0)
+        Assert.That(disenos.Items.Cast(Of Object).Select(Function(i) i.ToString()).ToArray(), Iz.EqualTo({"Colgante", "Oblea"}))
+
+        Dim cantidad As Control = ventana.Controls.Find("txt_cantidadetiquetas", True)(0)
+        Dim pulsar = Function(tecla As Char)
+                         Dim evento As New KeyPressEventArgs(tecla)
+                         GetType(Control).GetMethod("OnKeyPress", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(cantidad, {evento})
+                         Return evento.KeyChar
+                     End Function
+        Assert.That({pulsar("a"c), pulsar("4"c), pulsar(ChrW(8))}, Iz.EqualTo({ChrW(0), "4"c, ChrW(8)}))
+        ventana.Dispose()
+        bd._conexion.Close()
+    End Sub
+
+End Class
