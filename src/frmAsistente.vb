@@ -157,7 +157,7 @@ Public Class frmAsistente
         ' Configurar la URL y el cuerpo de la solicitud
         System.Net.ServicePointManager.SecurityProtocol = System.Net.SecurityProtocolType.Tls12
 
-        Dim url As String = "https://api.openai.com/v1/engines/davinci/completions"
+        Dim url As String = Configuration.ConfigurationManager.AppSettings("AsistenteURL") & "engines/davinci/completions"
         Dim request As System.Net.HttpWebRequest = System.Net.WebRequest.Create(url)
         request.Method = "POST"
         request.ContentType = "application/json"
@@ -260,5 +260,6 @@ Public Class frmAsistente
 
     Private Sub frmAsistente_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         client = New Net.Http.HttpClient()
+        client.BaseAddress = New Uri(Configuration.ConfigurationManager.AppSettings("AsistenteURL"))
     End Sub
 End Class
