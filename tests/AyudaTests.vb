@@ -33,4 +33,39 @@ Public Class AyudaTests
         End Using
     End Sub
 
+    <Test>
+    Public Sub ElTecladoDePantallaEscribeEnLaBusquedaYTapaLaRespuesta()
+        BaseDePrueba.Crear("PruebaAyuda")
+        Dim bd As ConexionBD = ConexionBD.AbrirConexionXTipoPrograma("PruebaAyuda")
+        Dim ventana As New frmArbol(bd._conexion, "C:", "\Datos", New Redimensionar(bd._conexion, "C:", "\Datos"), "CAS")
+        ventana.Show()
+        Dim pulsar = Sub(boton As Control) GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(boton, {EventArgs.Empty})
+        Dim teclado As Control = ventana.Controls.Find("PanelTeclado", True)(0)
+        pulsar(ventana.Controls.Find("btnMostrarTeclado", True)(0))
+        Assert.That({teclado.Visible, ventana.Controls.Find("trvEnlaces", True)(0).Visible}, Iz.EqualTo({True, False}))
+
+        Dim busqueda As Control = ventana.Controls.Find("txtBuscar", True)(0)
+        GetType(Control).GetMethod("OnGotFocus", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(busqueda, {EventArgs.Empty})
+        For Each letra As String In {"C", "A", "J", "A"}
+            pulsar(teclado.Controls.Cast(Of Control).First(Function(b) CStr(b.Tag) = letra))
+        Next
+        Assert.That(busqueda.Text, Iz.EqualTo("CAJA"))
+        ventana.Dispose()
+        bd._conexion.Close()
+    End Sub
+
+    <Test>
+    Public Sub ElManualDelMenuDeAyudaAbreElArbolDePreguntas()
+        BaseDePrueba.Crear("PruebaAyuda")
+        Dim bd As ConexionBD = ConexionBD.AbrirConexionXTipoPrograma("PruebaAyuda")
+        Dim menu As frmMenuAyuda = frmMenuAyuda.Instance(bd._conexion, "C:", "\Datos", New Redimensionar(bd._conexion, "C:", "\Datos"), "CAS")
+        menu.Show()
+        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(menu.Controls.Find("cmdManual", True)(0), {EventArgs.Empty})
+        Dim arbol As Form = Application.OpenForms.Cast(Of Form).Single(Function(f) TypeOf f Is frmArbol)
+        Assert.That(arbol.Visible)
+        arbol.Close()
+        menu.Close()
+        bd._conexion.Close()
+    End Sub
+
 End Class
