@@ -1,0 +1,16 @@
+<TestFixture>
+Public Class CodigosBarrasTests
+
+    <Test>
+    Public Sub Code128LlevaInicioDatosControlYFin()
+        ' Check of "ABC": (104 + 33*1 + 34*2 + 35*3) Mod 103 = 1, drawn as "!"; of "~": 95, past the
+        ' printable range, drawn as character 195.
+        Assert.That({Code128("ABC"), Code128("~")}, Iz.EqualTo({ChrW(204) & "ABC!" & ChrW(206), ChrW(204) & "~" & ChrW(195) & ChrW(206)}))
+    End Sub
+
+    <Test>
+    Public Sub Code39SoloGuardaSusCaracteresEnMayusculas()
+        Assert.That(c9f911a1c34a6b808e3bb56534d8ea270("ref-12_ñ/a"), Iz.EqualTo("REF-12/A"))
+    End Sub
+
+End Class
