@@ -115,9 +115,9 @@ Partial Public Class frm_imprimiretiquetas
                                 Else
 
                                     ' The handler is chosen by template size: 4x12 uses
-                                    ' PrintDocument1_PrintPage1, 5x12 uses
+                                    ' pd_imprimirproducto2renglones, 5x12 uses
                                     ' PrintDocument2_PrintPage and 6x20 uses
-                                    ' PrintDocument3_PrintPage. Any other size attaches no handler
+                                    ' PrintDocument1_PrintPage. Any other size attaches no handler
                                     ' before Print.
                                     Dim preliminar As New PrintDocument
                                     preliminar.PrinterSettings.PrinterName = Cetiqueta.impresora
@@ -161,7 +161,7 @@ Partial Public Class frm_imprimiretiquetas
                             secuenciaCorte = Translate(29329)
 
                             ' secuenciaCorte was just reset to Translate(29329), so the cut below
-                            ' uses that value unless PrintDocument4_PrintPage changes it.
+                            ' uses that value unless printDocument2_PrintPage_opcion2 changes it.
                             Dim visPreseleccion As New PrintDocument
                             visPreseleccion.PrinterSettings.PrinterName = Cetiqueta.impresora
 
@@ -194,7 +194,7 @@ Partial Public Class frm_imprimiretiquetas
                             doblePreseleccion.PrinterSettings.PrinterName = Cetiqueta.impresora
 
                             ' Same flow as the previous ticket path, but pages are drawn by
-                            ' PrintDocument5_PrintPage.
+                            ' pd_imprimirproducto2renglones.
                             AddHandler doblePreseleccion.PrintPage, AddressOf pd_imprimirproducto2renglones
                             doblePreseleccion.Print()
 
@@ -251,8 +251,8 @@ Partial Public Class frm_imprimiretiquetas
 
                             'dependiendo de las columnas hago el bucle
                             If Cetiqueta.columnas = 2 Then
-                                ' Two-column templates use PrintDocument6_PrintPage; every other
-                                ' column count uses PrintDocument7_PrintPage.
+                                ' Two-column templates use imprimeretiquetaspequenias_pagina; every other
+                                ' column count uses imprimeretiquetasgrandes_pagina.
                                 AddHandler etiquetasnormal.PrintPage, AddressOf imprimeretiquetaspequenias_pagina
                             Else
                                 AddHandler etiquetasnormal.PrintPage, AddressOf imprimeretiquetasgrandes_pagina
