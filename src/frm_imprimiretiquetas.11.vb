@@ -7,42 +7,6 @@ Partial Public Class frm_imprimiretiquetas
 #Region "Etiqueta"
     Partial Public Class Etiqueta
 #Region "Parametros des configuracion del a impresora"
-#Region "Variables"
-        ''' <summary>
-        ''' Each field backs exactly one property below. Until set, the fields hold the language
-        ''' defaults: False for the two flags and 0 for every Integer.
-        ''' </summary>
-        Private c_codigobarras_negrita As Boolean
-        Private c_codigobarras_centrado As Boolean
-        ''' <summary>
-        ''' The six single-letter fields are plain Integers stored independently, with nothing here
-        ''' relating them to each other or to the sizes below.
-        ''' </summary>
-        Private c_a As Integer
-        Private c_b As Integer
-        Private c_c As Integer
-        Private c_d As Integer
-        Private c_e As Integer
-        Private c_f As Integer
-        ''' <summary>
-        ''' Filas and Columnas start at 0, so a freshly created Etiqueta describes a sheet with no
-        ''' rows or columns until both are assigned.
-        ''' </summary>
-        Private c_filas As Integer
-        Private c_columnas As Integer
-        Private c_altoetiqueta As Integer
-        Private c_anchoetiqueta As Integer
-        Private c_altopapel As Integer
-        Private c_anchopapel As Integer
-        ''' <summary>
-        ''' Starts as Nothing, not an empty string, so readers of Impresora should handle both.
-        ''' </summary>
-        Private c_impresora As String
-        ''' <summary>
-        ''' Defaults to DateTime.MinValue until Fecha is assigned.
-        ''' </summary>
-        Private c_fecha As DateTime
-#End Region
 #Region "Propiedades"
         ''' <summary>
         ''' Like every property in this region, the setter stores Value directly, so later reads
@@ -50,18 +14,18 @@ Partial Public Class frm_imprimiretiquetas
         ''' </summary>
         Public Property Codigobarras_negrita() As Boolean
             Get
-                Return c_codigobarras_negrita
+                Return _codigobarras_negrita
             End Get
             Set
-                c_codigobarras_negrita = Value
+                _codigobarras_negrita = Value
             End Set
         End Property
         Public Property Codigobarras_centrado() As Boolean
             Get
-                Return c_codigobarras_centrado
+                Return _codigobarras_centrado
             End Get
             Set
-                c_codigobarras_centrado = Value
+                _codigobarras_centrado = Value
             End Set
         End Property
         ''' <summary>
@@ -70,50 +34,50 @@ Partial Public Class frm_imprimiretiquetas
         ''' </summary>
         Public Property A() As Integer
             Get
-                Return c_a
+                Return _espacio
             End Get
             Set
-                c_a = Value
+                _espacio = Value
             End Set
         End Property
         Public Property B() As Integer
             Get
-                Return c_b
+                Return _margenconstante
             End Get
             Set
-                c_b = Value
+                _margenconstante = Value
             End Set
         End Property
         Public Property C() As Integer
             Get
-                Return c_c
+                Return _margencodigodetodoslosdemas
             End Get
             Set
-                c_c = Value
+                _margencodigodetodoslosdemas = Value
             End Set
         End Property
         Public Property D() As Integer
             Get
-                Return c_d
+                Return _margentalla_color
             End Get
             Set
-                c_d = Value
+                _margentalla_color = Value
             End Set
         End Property
         Public Property E() As Integer
             Get
-                Return c_e
+                Return _margenpvp
             End Get
             Set
-                c_e = Value
+                _margenpvp = Value
             End Set
         End Property
         Public Property F() As Integer
             Get
-                Return c_f
+                Return _margencod_detodoslosdemas
             End Get
             Set
-                c_f = Value
+                _margencod_detodoslosdemas = Value
             End Set
         End Property
         ''' <summary>
@@ -121,18 +85,18 @@ Partial Public Class frm_imprimiretiquetas
         ''' </summary>
         Public Property Filas() As Integer
             Get
-                Return c_filas
+                Return _filas
             End Get
             Set
-                c_filas = Value
+                _filas = Value
             End Set
         End Property
         Public Property Columnas() As Integer
             Get
-                Return c_columnas
+                Return _columnas
             End Get
             Set
-                c_columnas = Value
+                _columnas = Value
             End Set
         End Property
         ''' <summary>
@@ -140,34 +104,34 @@ Partial Public Class frm_imprimiretiquetas
         ''' </summary>
         Public Property Altoetiqueta() As Integer
             Get
-                Return c_altoetiqueta
+                Return _altoetiqueta
             End Get
             Set
-                c_altoetiqueta = Value
+                _altoetiqueta = Value
             End Set
         End Property
         Public Property Anchoetiqueta() As Integer
             Get
-                Return c_anchoetiqueta
+                Return _anchoetiqueta
             End Get
             Set
-                c_anchoetiqueta = Value
+                _anchoetiqueta = Value
             End Set
         End Property
         Public Property Altopapel() As Integer
             Get
-                Return c_altopapel
+                Return _altopapel
             End Get
             Set
-                c_altopapel = Value
+                _altopapel = Value
             End Set
         End Property
         Public Property Anchopapel() As Integer
             Get
-                Return c_anchopapel
+                Return _anchopapel
             End Get
             Set
-                c_anchopapel = Value
+                _anchopapel = Value
             End Set
         End Property
         ''' <summary>
@@ -176,10 +140,10 @@ Partial Public Class frm_imprimiretiquetas
         ''' </summary>
         Public Property Impresora() As String
             Get
-                Return c_impresora
+                Return _impresora
             End Get
             Set
-                c_impresora = Value
+                _impresora = Value
             End Set
         End Property
         ''' <summary>
@@ -187,10 +151,10 @@ Partial Public Class frm_imprimiretiquetas
         ''' </summary>
         Public Property Fecha() As DateTime
             Get
-                Return c_fecha
+                Return _fecha
             End Get
             Set
-                c_fecha = Value
+                _fecha = Value
             End Set
         End Property
 #End Region

@@ -77,4 +77,20 @@ Public Class ImprimirEtiquetasTests
         Assert.That({letra.Handled, cifra.Handled}, Iz.EqualTo({True, False}))
     End Sub
 
+    <Test>
+    Public Sub ElegirUnDisenoCargaSuPlantilla()
+        bd.GrabacionBD("INSERT INTO families (codigo, descripcion, hostelera, NIF_EMPRESA, imagen) VALUES (4, 'Oblea 40', 'SE', 'B1', '4')")
+        bd.GrabacionBD("INSERT INTO Etiquetas (ID_Etiqueta, UnidadMedida, X, tipoCodigobarras) VALUES (4, 'Gramo', 12, 'Zebra')")
+        ventana.Dispose()
+        ventana = New frm_imprimiretiquetas(bd._conexion, "C:", "\Datos", New Redimensionar(bd._conexion, "C:", "\Datos"), "CAS")
+        ventana.Show()
+        Control(Of Control)("frImprimirAPartir").Visible = True
+        Pulsar("cmdBoton")
+
+        Assert.That(Control(Of Label)("lblNomEtiqueta").Text, Iz.EqualTo("1,40,1"))
+        Assert.That(Control(Of Control)("frImprimirAPartir").Visible, Iz.False)
+        Dim plantilla As Object = GetType(frm_imprimiretiquetas).GetField("Cetiqueta", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(ventana)
+        Assert.That({plantilla.A, plantilla.Impresora}, Iz.EqualTo({12, "Zebra"}))
+    End Sub
+
 End Class
