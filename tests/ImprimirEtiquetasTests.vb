@@ -27,6 +27,7 @@ Public Class ImprimirEtiquetasTests
         bd = ConexionBD.AbrirConexionXTipoPrograma("PruebaImprimir")
         bd.GrabacionBD("INSERT INTO pru_barras VALUES (7, 'Camisa', '8412345678905', 'A1')")
         bd.GrabacionBD("INSERT INTO pru_barras VALUES (9, 'Pantalón', '8400000000017', 'A2')")
+        bd.GrabacionBD("INSERT INTO families (codigo, descripcion, hostelera, NIF_EMPRESA, imagen) VALUES (4, 'Oblea 40', 'SE', 'B1', '4')")
         ventana = New frm_imprimiretiquetas(bd._conexion, "C:", "\Datos", New Redimensionar(bd._conexion, "C:", "\Datos"), "CAS")
         ventana.Show()
     End Sub
@@ -79,11 +80,7 @@ Public Class ImprimirEtiquetasTests
 
     <Test>
     Public Sub ElegirUnDisenoCargaSuPlantilla()
-        bd.GrabacionBD("INSERT INTO families (codigo, descripcion, hostelera, NIF_EMPRESA, imagen) VALUES (4, 'Oblea 40', 'SE', 'B1', '4')")
         bd.GrabacionBD("INSERT INTO Etiquetas (ID_Etiqueta, UnidadMedida, X, tipoCodigobarras) VALUES (4, 'Gramo', 12, 'Zebra')")
-        ventana.Dispose()
-        ventana = New frm_imprimiretiquetas(bd._conexion, "C:", "\Datos", New Redimensionar(bd._conexion, "C:", "\Datos"), "CAS")
-        ventana.Show()
         Control(Of Control)("frImprimirAPartir").Visible = True
         Pulsar("cmdBoton")
 
