@@ -59,6 +59,23 @@ Public Class ImprimirEtiquetasTests
     End Sub
 
     <Test>
+    Public Sub LaColumnaBorrarQuitaLaFilaPulsada()
+        Pulsar("bt_ver_todos")
+        ElegirFila(0)
+        Control(Of TextBox)("txt_cantidadetiquetas").Text = "3"
+        Pulsar("bt_confirmarcantidad")
+        Dim seleccion As DataGridView = Control(Of DataGridView)("grid_seleccion")
+        Dim etiquetas As DataGridView = Control(Of DataGridView)("grid_seleccion_2")
+        Dim pulsarCelda = Sub(rejilla As DataGridView, columna As String, fila As Integer) GetType(DataGridView).GetMethod("OnCellClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(rejilla, {New DataGridViewCellEventArgs(rejilla.Columns(columna).Index, fila)})
+
+        pulsarCelda(etiquetas, "nombre_sel_2", 0)
+        pulsarCelda(etiquetas, "Borrar", 2)
+        Assert.That({seleccion.Rows.Count, etiquetas.Rows.Count}, Iz.EqualTo({1, 2}))
+        pulsarCelda(seleccion, "Borrar2", 0)
+        Assert.That({seleccion.Rows.Count, etiquetas.Rows.Count}, Iz.EqualTo({0, 1}))
+    End Sub
+
+    <Test>
     Public Sub CantidadCeroOVaciaNoAnadeEtiquetasYLaCantidadSoloAdmiteCifras()
         Pulsar("bt_buscarnombre")
         ElegirFila(0)
