@@ -340,7 +340,7 @@ Partial Public Class frm_imprimiretiquetas
     End Sub
 
     ''' <summary>
-    ''' With a code typed in, the code is kept in codigo_produc, the grid is emptied and the search
+    ''' With a code typed in, the code is kept in codigo_buscar, the grid is emptied and the search
     ''' runs. With an empty box it falls back to listing every product without emptying the grid.
     ''' </summary>
     Private Sub Bt_buscarcodigo_Click(sender As Object, e As EventArgs) Handles bt_buscarcodigo.Click
@@ -349,7 +349,7 @@ Partial Public Class frm_imprimiretiquetas
         lb_titulogrid.Visible = True
         txt_nombreproducto.Text = ""
         If Not txt_codigoproducto.Text = "" Then
-            codigo_produc = txt_codigoproducto.Text
+            codigo_buscar = txt_codigoproducto.Text
             While grid_productos.Rows.Count > 0
                 grid_productos.Rows.RemoveAt(0)
             End While

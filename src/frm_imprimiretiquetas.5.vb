@@ -234,7 +234,7 @@ Partial Public Class frm_imprimiretiquetas
             lb_titulogrid.Visible = True
             ' An empty code shows a prompt and leaves the previous results in place.
             If txt_codigoproducto.Text <> "" Then
-                codigobuscar = txt_codigoproducto.Text
+                codigo_buscar = txt_codigoproducto.Text
                 ' Rows are removed one at a time from the top until the grid is empty, so the code
                 ' search starts from a clean list.
                 While grid_productos.Rows.Count > 0

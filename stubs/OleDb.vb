@@ -104,10 +104,12 @@ Namespace Global.System.Data.OleDb
             End Set
         End Property
 
-        ''' <summary>Jet SQL that SQLite reads otherwise: "SELECT TOP n ..." ends in "LIMIT n", N'text' is 'text'.</summary>
+        ''' <summary>Jet and SQL Server SQL that SQLite reads otherwise: "SELECT TOP n ..." ends in "LIMIT n",
+        ''' N'text' is 'text', and a + beside a text literal joins texts (||).</summary>
         Private Shared Function Dialecto(ByVal sql As String) As String
             Dim tope As Match = Regex.Match(sql, "^\s*select\s+top\s+(\d+)\s+", RegexOptions.IgnoreCase)
             If tope.Success Then sql = "SELECT " & sql.Substring(tope.Length) & " LIMIT " & tope.Groups(1).Value
+            sql = Regex.Replace(sql, "'(?:[^']|'')*'(?:\s*\+)?|\+(?=\s*')", Function(m) If(m.Value.EndsWith("+"), m.Value.TrimEnd("+"c) & "||", If(m.Value = "+", "||", m.Value)))
             Return Regex.Replace(sql, "(?<=[=\s(,])N'", "'")
         End Function
 

@@ -59,6 +59,25 @@ Public Class ImprimirEtiquetasTests
     End Sub
 
     <Test>
+    Public Sub BuscarPorCodigoMuestraElProductoConSuMarcaYReferencia()
+        bd.GrabacionBD("INSERT INTO linea VALUES (1, 'CAMISERIA')")
+        bd.GrabacionBD("INSERT INTO producto VALUES ('P7', 'Camisa azul', 12, 'Levis', 'X10', '8412345678905', 1, 1)")
+        bd.GrabacionBD("INSERT INTO producto VALUES ('P9', 'Camisa roja', 14, NULL, NULL, '8400000000017', 1, 1)")
+        Dim productos As DataGridView = Control(Of DataGridView)("grid_productos")
+        Dim codigo As TextBox = Control(Of TextBox)("txt_codigoproducto")
+
+        codigo.Text = "8412345678905"
+        Pulsar("bt_buscarcodigo")
+        Assert.That({productos.Rows.Count, productos.Rows(0).Cells(0).Value, productos.Rows(0).Cells(1).Value, productos.Rows(0).Cells(4).Value}, Iz.EqualTo({1, "Levis/X10", "P7", "12"}))
+        codigo.Text = "P9"
+        GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(codigo, {New KeyEventArgs(Keys.Enter)})
+        Assert.That({productos.Rows.Count, productos.Rows(0).Cells(0).Value, productos.Rows(0).Cells(1).Value}, Iz.EqualTo({1, "CAMISERIA", "P9"}))
+        codigo.Text = "0000"
+        Pulsar("bt_buscarcodigo")
+        Assert.That(productos.Rows.Count, Iz.EqualTo(0))
+    End Sub
+
+    <Test>
     Public Sub LaColumnaBorrarQuitaLaFilaPulsada()
         Pulsar("bt_ver_todos")
         ElegirFila(0)
