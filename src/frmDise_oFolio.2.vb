@@ -253,7 +253,6 @@ Partial Public Class frmDiseñoFolio
     Private margen_vertical As Integer = -1
     Private n_lineas As Integer
     Private altura_prod_etiq As Integer
-    Private nombre_impresora As String = ""
 
 
 End Class

@@ -310,9 +310,9 @@ Partial Public Class frmDiseñoFolio
             End Select
 
             lb_impresora.Text = "Impresora: " & IIf(IsDBNull(dt!Etiqueta_dise_impresora), "", dt!Etiqueta_dise_impresora)
-            ' The printer name goes into nombre_impresora, the same field a printer button sets
+            ' The printer name goes into impresora, the same field a printer button sets
             ' when clicked. A null name becomes empty.
-            nombre_impresora = IIf(IsDBNull(dt!Etiqueta_dise_impresora), "", dt!Etiqueta_dise_impresora)
+            impresora = IIf(IsDBNull(dt!Etiqueta_dise_impresora), "", dt!Etiqueta_dise_impresora)
 
             ' Margins a and b come from the left and right columns. e comes from the row
             ' separator, and f comes from the top margin.
@@ -411,7 +411,7 @@ Partial Public Class frmDiseñoFolio
 
     ''' <summary>
     ''' Prt is the clicked ObjetoPanel. Its Valor is read back as the DatosImpresora stored by
-    ''' CargarImpresoras. The chosen name then replaces the label text and nombre_impresora, and the
+    ''' CargarImpresoras. The chosen name then replaces the label text and impresora, and the
     ''' label-count groups are shown.
     ''' </summary>
     Private Sub objpanel_Imp_ClickBoton(sender As Object, Prt As Object)
@@ -423,7 +423,7 @@ Partial Public Class frmDiseñoFolio
 
         lb_impresora.Text = "Impresora: " & objimp.nombre_impresora
 
-        nombre_impresora = objimp.nombre_impresora
+        impresora = objimp.nombre_impresora
 
         GroupNumEtiquetas.Visible = True
         GroupBox3.Visible = True
