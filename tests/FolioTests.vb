@@ -48,4 +48,16 @@ Public Class FolioTests
         bd._conexion.Close()
     End Sub
 
+    <Test>
+    Public Sub OtroIdiomaTraduceLosTextosDesdeIdiomas()
+        BaseDePrueba.Crear("PruebaFolio")
+        Dim bd As ConexionBD = ConexionBD.AbrirConexionXTipoPrograma("PruebaFolio")
+        bd.GrabacionBD("INSERT INTO IDIOMAS (VALOR, TEXTO_TRADUCIDO) VALUES ('Probar impresora', 'Test printer')")
+        Dim ventana As New frmDiseñoFolio(bd._conexion, "C:", "\Datos", New Redimensionar(bd._conexion, "C:", "\Datos"), "ENG", 0)
+
+        Assert.That({ventana.Controls.Find("Button1", True)(0).Text, ventana.Controls.Find("cmd60", True)(0).Text}, Iz.EqualTo({"Test printer", "60 Etiquetas"}))
+        ventana.Dispose()
+        bd._conexion.Close()
+    End Sub
+
 End Class
