@@ -27,8 +27,8 @@ Partial Public Class frm_imprimiretiquetas
     Dim _ObjetoConexion As ConexionBD
 
     ''' <summary>
-    ''' Raw text of the quantity box, captured when Enter is pressed and kept unparsed, so any text,
-    ''' including an empty box, is stored as typed.
+    ''' Unused: Enter keeps the quantity box's raw text in cantidadetiquetastxt, as the confirm
+    ''' button does.
     ''' </summary>
     Dim CantidadEtiquetas_ As String
 
@@ -54,7 +54,7 @@ Partial Public Class frm_imprimiretiquetas
 
         ' Only Enter acts; other keys pass through to the box unchanged.
         If e.KeyCode = Keys.Enter Then
-            CantidadEtiquetas_ = txt_cantidadetiquetas.Text
+            cantidadetiquetastxt = txt_cantidadetiquetas.Text
             ' The boxes are cleared only after this call returns, so the entered product and
             ' quantity are still on the form while it runs.
             cargaretiquetasseleccionada()
@@ -65,8 +65,8 @@ Partial Public Class frm_imprimiretiquetas
             ' The next entry starts at the product code box: it gets the focus colour, and the
             ' quantity box goes back to its normal colour.
             txt_codigoproducto.Focus()
-            txt_codigoproducto.BackColor = ColoreoGeneralTXT.ObtenerColor_Foco
-            txt_cantidadetiquetas.BackColor = ColoreoGeneralTXT.ObtenercolorTextBox
+            txt_codigoproducto.BackColor = Colores.ObtenerColor_Foco
+            txt_cantidadetiquetas.BackColor = Colores.ObtenercolorTextBox
 
             lb_nombreproducto.Text = ""
         End If

@@ -56,6 +56,12 @@ Public Class ImprimirEtiquetasTests
         Assert.That(seleccion.Rows.Cast(Of DataGridViewRow).Select(Function(f) f.Cells(0).Value & "x" & f.Cells(5).Value).ToArray(), Iz.EqualTo({"8412345678905x3", "8400000000017x2"}))
         Dim etiquetas As DataGridView = Control(Of DataGridView)("grid_seleccion_2")
         Assert.That(etiquetas.Rows.Cast(Of DataGridViewRow).Select(Function(f) f.Cells(1).Value).ToArray(), Iz.EqualTo({"Camisa", "Camisa", "Camisa", "Pantalón", "Pantalón"}))
+
+        Pulsar("bt_ver_todos")
+        ElegirFila(0)
+        Control(Of TextBox)("txt_cantidadetiquetas").Text = "2"
+        GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Control(Of TextBox)("txt_cantidadetiquetas"), {New KeyEventArgs(Keys.Enter)})
+        Assert.That({seleccion.Rows(2).Cells(5).Value, etiquetas.Rows.Count}, Iz.EqualTo({"2", 7}))
     End Sub
 
     <Test>
