@@ -109,7 +109,7 @@ Namespace Global.System.Data.OleDb
         Private Shared Function Dialecto(ByVal sql As String) As String
             Dim tope As Match = Regex.Match(sql, "^\s*select\s+top\s+(\d+)\s+", RegexOptions.IgnoreCase)
             If tope.Success Then sql = "SELECT " & sql.Substring(tope.Length) & " LIMIT " & tope.Groups(1).Value
-            sql = Regex.Replace(sql, "'(?:[^']|'')*'(?:\s*\+)?|\+(?=\s*')", Function(m) If(m.Value.EndsWith("+"), m.Value.TrimEnd("+"c) & "||", If(m.Value = "+", "||", m.Value)))
+            sql = Regex.Replace(sql, "'(?:[^']|'')*'(?:\s*\+)?|\+(?=\s*')", Function(m) If(m.Value.EndsWith("+"), m.Value.TrimEnd("+"c) & "||", m.Value))
             Return Regex.Replace(sql, "(?<=[=\s(,])N'", "'")
         End Function
 
