@@ -18,7 +18,15 @@ Public Class ImprimirEtiquetasTests
     Private Sub ElegirFila(ByVal fila As Integer)
         Dim rejilla As DataGridView = Control(Of DataGridView)("grid_productos")
         rejilla.CurrentCell = rejilla.Rows(fila).Cells(1)
-        GetType(DataGridView).GetMethod("OnCellClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(rejilla, {New DataGridViewCellEventArgs(1, fila)})
+        PulsarCelda(rejilla, 1, fila)
+    End Sub
+
+    Private Shared Sub PulsarCelda(ByVal rejilla As DataGridView, ByVal columna As Integer, ByVal fila As Integer)
+        GetType(DataGridView).GetMethod("OnCellClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(rejilla, {New DataGridViewCellEventArgs(columna, fila)})
+    End Sub
+
+    Private Shared Sub PulsarEnter(ByVal caja As Control)
+        GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(caja, {New KeyEventArgs(Keys.Enter)})
     End Sub
 
     <SetUp>
@@ -60,7 +68,7 @@ Public Class ImprimirEtiquetasTests
         Pulsar("bt_ver_todos")
         ElegirFila(0)
         Control(Of TextBox)("txt_cantidadetiquetas").Text = "2"
-        GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Control(Of TextBox)("txt_cantidadetiquetas"), {New KeyEventArgs(Keys.Enter)})
+        PulsarEnter(Control(Of TextBox)("txt_cantidadetiquetas"))
         Assert.That({seleccion.Rows(2).Cells(5).Value, etiquetas.Rows.Count}, Iz.EqualTo({"2", 7}))
     End Sub
 
@@ -76,7 +84,7 @@ Public Class ImprimirEtiquetasTests
         Pulsar("bt_buscarcodigo")
         Assert.That({productos.Rows.Count, productos.Rows(0).Cells(0).Value, productos.Rows(0).Cells(1).Value, productos.Rows(0).Cells(4).Value}, Iz.EqualTo({1, "Levis/X10", "P7", "12"}))
         codigo.Text = "P9"
-        GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(codigo, {New KeyEventArgs(Keys.Enter)})
+        PulsarEnter(codigo)
         Assert.That({productos.Rows.Count, productos.Rows(0).Cells(0).Value, productos.Rows(0).Cells(1).Value}, Iz.EqualTo({1, "CAMISERIA", "P9"}))
         codigo.Text = "0000"
         Pulsar("bt_buscarcodigo")
@@ -91,12 +99,11 @@ Public Class ImprimirEtiquetasTests
         Pulsar("bt_confirmarcantidad")
         Dim seleccion As DataGridView = Control(Of DataGridView)("grid_seleccion")
         Dim etiquetas As DataGridView = Control(Of DataGridView)("grid_seleccion_2")
-        Dim pulsarCelda = Sub(rejilla As DataGridView, columna As String, fila As Integer) GetType(DataGridView).GetMethod("OnCellClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(rejilla, {New DataGridViewCellEventArgs(rejilla.Columns(columna).Index, fila)})
 
-        pulsarCelda(etiquetas, "nombre_sel_2", 0)
-        pulsarCelda(etiquetas, "Borrar", 2)
+        PulsarCelda(etiquetas, etiquetas.Columns("nombre_sel_2").Index, 0)
+        PulsarCelda(etiquetas, etiquetas.Columns("Borrar").Index, 2)
         Assert.That({seleccion.Rows.Count, etiquetas.Rows.Count}, Iz.EqualTo({1, 2}))
-        pulsarCelda(seleccion, "Borrar2", 0)
+        PulsarCelda(seleccion, seleccion.Columns("Borrar2").Index, 0)
         Assert.That({seleccion.Rows.Count, etiquetas.Rows.Count}, Iz.EqualTo({0, 1}))
     End Sub
 
