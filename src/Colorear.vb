@@ -1016,11 +1016,11 @@ Public Class Colorear
     End Sub
     ''' <summary>
     ''' Keeps a caption only if it is longer than one character and the regex finds, in its
-    ''' lower-cased form, a single-quoted C followed by digits.
+    ''' lower-cased form, a single-quoted c followed by digits.
     ''' </summary>
     Private Sub ListaCampos(ByVal cadena As String)
         If cadena.Length > 1 Then
-            Dim rx As New Regex("'C[0-9][0-9]*'")
+            Dim rx As New Regex("'c[0-9][0-9]*'")
             Dim mc As MatchCollection = rx.Matches(LCase(cadena))
             If mc.Count > 0 Then
                 Me.ListaElementosNoColorear.Add(cadena)
@@ -1056,11 +1056,11 @@ Public Class Colorear
                 If s.Contains("'") Then
                     s = s.Replace("'", "''")
                 End If
-                dr = cBD.ConsultaBD_DataTableReader("SELECT NEMO FROM Validar WHERE NEMO ='" & Replace(s, "'", "''") & "'")
+                dr = cBD.ConsultaBD_DataTableReader("SELECT NEMO FROM Validar WHERE NEMO ='" & s & "'")
                 If dr.Read = False Then
 
                     dr.Close()
-                    cBD.GrabacionBD("INSERT INTO Validar (CODREG,NEMO) VALUES (" & i & ",'" & Replace(s, "'", "''") & "')")
+                    cBD.GrabacionBD("INSERT INTO Validar (CODREG,NEMO) VALUES (" & i & ",'" & s & "')")
 
                     i = i + 1
                 End If

@@ -137,7 +137,7 @@ Public Class ConexionBD
             consulta = consulta.Replace("LEN(", "LENGTH(")
             consulta = consulta.Replace("|*|", ",|,")
             consulta = Regex.Replace(consulta, "Like", " LIKE ", RegexOptions.IgnoreCase)
-            consulta = Regex.Replace(consulta, "(Not)*(\s|\t)*Like", " NOT LIKE ", RegexOptions.IgnoreCase)
+            consulta = Regex.Replace(consulta, "\bNot(\s|\t)*Like", " NOT LIKE ", RegexOptions.IgnoreCase)
         End If
         Dim dr As OleDb.OleDbDataReader
         Dim oComando_bd As New OleDb.OleDbCommand
@@ -173,7 +173,7 @@ Public Class ConexionBD
             consulta = consulta.Replace("LEN(", "LENGTH(")
             consulta = consulta.Replace("|*|", ",|,")
             consulta = Regex.Replace(consulta, "Like", " LIKE ", RegexOptions.IgnoreCase)
-            consulta = Regex.Replace(consulta, "(Not)*(\s|\t)*Like", " NOT LIKE ", RegexOptions.IgnoreCase)
+            consulta = Regex.Replace(consulta, "\bNot(\s|\t)*Like", " NOT LIKE ", RegexOptions.IgnoreCase)
         End If
         Dim dr As DataTableReader
         Dim da As OleDb.OleDbDataAdapter
@@ -213,7 +213,7 @@ Public Class ConexionBD
             consulta = consulta.Replace("LEN(", "LENGTH(")
             consulta = consulta.Replace("|*|", ",|,")
             consulta = Regex.Replace(consulta, "Like", " LIKE ", RegexOptions.IgnoreCase)
-            consulta = Regex.Replace(consulta, "(Not)*(\s|\t)*Like", " NOT LIKE ", RegexOptions.IgnoreCase)
+            consulta = Regex.Replace(consulta, "\bNot(\s|\t)*Like", " NOT LIKE ", RegexOptions.IgnoreCase)
         End If
         Dim da As OleDb.OleDbDataAdapter
         Try
@@ -243,14 +243,16 @@ Public Class ConexionBD
             consulta = consulta.Replace("LEN(", "LENGTH(")
             consulta = consulta.Replace("|*|", ",|,")
             consulta = Regex.Replace(consulta, "Like", " LIKE ", RegexOptions.IgnoreCase)
-            consulta = Regex.Replace(consulta, "(Not)*(\s|\t)*Like", " NOT LIKE ", RegexOptions.IgnoreCase)
+            consulta = Regex.Replace(consulta, "\bNot(\s|\t)*Like", " NOT LIKE ", RegexOptions.IgnoreCase)
         End If
         Dim oComando_bd As New OleDb.OleDbCommand
         Try
             oComando_bd = New OleDb.OleDbCommand(consulta, _conexion)
             GrabacionBD = oComando_bd.ExecuteNonQuery
         Catch ex As OleDb.OleDbException
+            GrabacionBD = -1
         Catch ex As Exception
+            GrabacionBD = -1
         End Try
         If oComando_bd IsNot Nothing Then
             oComando_bd.Dispose()
@@ -288,7 +290,7 @@ Public Class ConexionBD
                     sConsulta = sConsulta & campos(ind) & ","
                 Else
                     If tienda.Length > 0 Then
-                        sConsulta = sConsulta & campos(ind) & ","                      ' Si es migracion : IDTIENDA=IDTIENDA
+                        sConsulta = sConsulta & campos(ind) & ",IDTIENDA)"             ' Si es migracion : se añade IDTIENDA
                     Else
                         sConsulta = sConsulta & campos(ind) & ")"                      ' Si es  Normal :  el parentesis
                     End If
@@ -301,11 +303,10 @@ Public Class ConexionBD
         If GRL.Length > 0 Then
             If tienda.Length > 0 Then
                 GRL = Mid(GRL, 1, Len(GRL) - 1)
-                GRL = GRL & ", IDTIENDA=" & tienda & ")"
+                GRL = GRL & ", '" & tienda & "')"
             End If
             sql_final = "insert into " & Tabla & " " & sConsulta & " values " & GRL
-            GrabacionBD(sql_final)
-            If Migracion = True Then
+            If GrabacionBD(sql_final) <> -1 And Migracion = True Then
                 Actualizador_BD_Remota(sql_final, tienda)
             End If
         End If
@@ -388,9 +389,9 @@ Public Class ConexionBD
                     Dim cadenaCondicionOR As String = ""
                     For ind = 0 To c_or.Count - 1
                         If ind = (c_or.Count - 1) Then
-                            cadenaCondicionOR = cadenaCondicionOR & " and " & c_or(ind).ToString
+                            cadenaCondicionOR = cadenaCondicionOR & c_or(ind).ToString
                         Else
-                            cadenaCondicionOR = cadenaCondicionOR & " and " & c_or(ind).ToString & " or "
+                            cadenaCondicionOR = cadenaCondicionOR & c_or(ind).ToString & " or "
                         End If
                     Next
                     sql_final = sql_final & " WHERE " & cadenaCondicionOR
@@ -406,8 +407,7 @@ Public Class ConexionBD
             ' Guardamos la modificacion en el log (TABLA INCIDENCIAS)
             GenerarIncidencia(Tabla, condicion, GRL, DetalleModificacion, CodIncidencia, codEmpleado_autor, textolibreincidencia)
         End If
-        GrabacionBD(sql_final)
-        If Migracion = True Then
+        If GrabacionBD(sql_final) <> -1 And Migracion = True Then
             Actualizador_BD_Remota(sql_final, tienda)
         End If
     End Sub
@@ -421,9 +421,7 @@ Public Class ConexionBD
             sql_final = "DELETE FROM " & Tabla & " WHERE " & condicion
         End If
 
-        GrabacionBD(sql_final)
-
-        If Migracion = True Then
+        If GrabacionBD(sql_final) <> -1 And Migracion = True Then
             Actualizador_BD_Remota(sql_final, tienda)
         End If
     End Sub
@@ -481,7 +479,7 @@ Public Class ConexionBD
                 End Select
             End If
         Next ' proximo campo
-        GRL = Mid(GRL, 1, Len(GRL) - 2)
+        GRL = Mid(GRL, 1, Len(GRL) - 1)
         GRL = "(" & GRL & ")"
         obt_GRL = GRL
     End Function
@@ -540,7 +538,7 @@ Public Class ConexionBD
                 End Select
             End If
         Next ' proximo campo
-        GRL = Mid(GRL, 1, Len(GRL) - 2)
+        GRL = Mid(GRL, 1, Len(GRL) - 1)
         GRL = GRL
         obt_GRL_update = GRL
     End Function
@@ -600,7 +598,7 @@ Public Class ConexionBD
                 End Select
             End If
         Next ' proximo campo
-        GRL = Mid(GRL, 1, Len(GRL) - 2)
+        GRL = Mid(GRL, 1, Len(GRL) - 1)
         obt_GRL_updateRegistro = GRL
     End Function
     '
@@ -880,9 +878,9 @@ Public Class ConexionBD
         Dim i = FreeFile()
         Dim archMigracion As String
         If tienda = "NOLIMIT" Then
-            archMigracion = Dir(rutaMigracion & "\micosto2", 0)
+            archMigracion = IO.Path.Combine(rutaMigracion, "micosto2")
         Else
-            archMigracion = Dir(rutaMigracion & "\actualizador_bd_remota.txt", 0)
+            archMigracion = IO.Path.Combine(rutaMigracion, "actualizador_bd_remota.txt")
         End If
         Dim sw As New System.IO.StreamWriter(archMigracion, True)
         sw.WriteLine(cadenaSql)

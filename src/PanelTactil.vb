@@ -301,6 +301,8 @@ Public Class PanelTactil
         Me.potencialNumPaneles = CDbl(numObjetos) / CDbl(Me.NumFilasPanel_x_NumColumnasPanel)
 
         Me.listaVisualizarMovimiento = lista
+        ' A new list starts on Panel_2 at Left 0, whatever panel the previous list was showing.
+        Me.colocarPaneles()
         ' by default se muestra el contenedor de en medio con los primeros objetos de la lista
         mostrarTableLayOut(Me.Panel_2, lambda)
 

@@ -474,7 +474,7 @@ Public Class frm_principal
                 codigolista1 = CInt(grid_etiquetas.Rows(Cfila1).Cells(0).Value.ToString)
                 Dim oDataTableReader As DataTableReader = Me.oConexionBD.ConsultaBD_DataTableReader("Select DiseñoVigente from F_CBDisenos where codigo=" & codigolista & "")
                 If oDataTableReader.Read = True Then
-                    Tipo = CStr(oDataTableReader("DiseñoVigente"))
+                    Tipo = oDataTableReader("DiseñoVigente").ToString
                 End If
                 ' DiseñoVigente picks the editor: "2" opens frmDiseñoFolio, "1" opens
                 ' frmDiseñoEtiqueta, and "3" and "4" open frmDiseñoGondola with False and True.

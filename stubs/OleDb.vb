@@ -105,10 +105,13 @@ Namespace Global.System.Data.OleDb
         End Property
 
         ''' <summary>Jet and SQL Server SQL that SQLite reads otherwise: "SELECT TOP n ..." ends in "LIMIT n",
-        ''' N'text' is 'text', and a + beside a text literal joins texts (||).</summary>
+        ''' N'text' is 'text', a + beside a text literal joins texts (||), and "UPDATE [t] AS a SET a.col=..."
+        ''' names its columns without the alias.</summary>
         Private Shared Function Dialecto(ByVal sql As String) As String
             Dim tope As Match = Regex.Match(sql, "^\s*select\s+top\s+(\d+)\s+", RegexOptions.IgnoreCase)
             If tope.Success Then sql = "SELECT " & sql.Substring(tope.Length) & " LIMIT " & tope.Groups(1).Value
+            Dim apodo As Match = Regex.Match(sql, "^\s*update\s+\S+\s+as\s+(\w+)\s", RegexOptions.IgnoreCase)
+            If apodo.Success Then sql = Regex.Replace(sql, "\b" & apodo.Groups(1).Value & "\.", "")
             sql = Regex.Replace(sql, "'(?:[^']|'')*'(?:\s*\+)?|\+(?=\s*')", Function(m) If(m.Value.EndsWith("+"), m.Value.TrimEnd("+"c) & "||", m.Value))
             Return Regex.Replace(sql, "(?<=[=\s(,])N'", "'")
         End Function

@@ -43,4 +43,22 @@ Public Class PrincipalTests
         bd._conexion.Close()
     End Sub
 
+    <Test>
+    Public Sub VerUnDisenoSinTipoNoAbreNada()
+        BaseDePrueba.Crear("PruebaPrincipal")
+        Dim bd As ConexionBD = ConexionBD.AbrirConexionXTipoPrograma("PruebaPrincipal")
+        bd.GrabacionBD("INSERT INTO F_CBDisenos (Codigo, Nombre, FechaActualización) VALUES (1, 'Sin tipo', '2026-12-20')")
+        Dim ventana As New frm_principal(bd._conexion, "C:", "\Datos", New Redimensionar(bd._conexion, "C:", "\Datos"), "CAS")
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("es-ES")
+        ventana.Show()
+        Dim rejilla As DataGridView = ventana.Controls.Find("grid_etiquetas", True)(0)
+        rejilla.CurrentCell = rejilla.Rows(0).Cells(1)
+        GetType(DataGridView).GetMethod("OnCellClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(rejilla, {New DataGridViewCellEventArgs(rejilla.Columns("VerDiseno").Index, 0)})
+
+        Assert.That(Application.OpenForms.Count, Iz.EqualTo(1))
+        Assert.That(rejilla.Rows(0).Cells(1).Value, Iz.EqualTo("Sin tipo"))
+        ventana.Close()
+        bd._conexion.Close()
+    End Sub
+
 End Class
