@@ -31,7 +31,7 @@ Partial Public Class frmArbol
             ' Matched separately from "GUARDAR", since Select Case compares the whole string and
             ' not a prefix.
             Case "GUARDAR COMO"
-                strPalabra = "Gunardar como"
+                strPalabra = "Guardar como"
             Case "MARCAR COMO FAVORITOS"
                 strPalabra = "Marcar como favorito"
             Case "PREVISUALIZAR"

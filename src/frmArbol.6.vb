@@ -135,6 +135,7 @@ Partial Public Class frmArbol
             dsArbol.Reset()
             ' The table name used here is the one LlenarArbol reads.
             da.Fill(dsArbol, ObtenerTextoTraduccion(14615))
+            miConexion.Close()
         End If
 
     End Sub
@@ -266,6 +267,7 @@ Partial Public Class frmArbol
                 aux &= reader(ObtenerTextoTraduccion(15359))
             End While
             reader.Close()
+            miConexion.Close()
 
         End If
         Return aux
@@ -292,6 +294,7 @@ Partial Public Class frmArbol
                 aux &= reader(ObtenerTextoTraduccion(15359))
             End While
             reader.Close()
+            miConexion.Close()
 
         End If
         Return aux
@@ -408,6 +411,7 @@ Partial Public Class frmArbol
             dsArbol = New DataSet
             Dim da As New OleDbDataAdapter("SELECT * FROM [ARBOL_" & idUsuario & "]", miConexion)
             da.Fill(dsArbol, ObtenerTextoTraduccion(14615))
+            miConexion.Close()
         End If
     End Sub
 End Class

@@ -241,16 +241,21 @@ Public Class frmAsistente
 
         Dim content = New Net.Http.StringContent(contenidoJson, System.Text.Encoding.UTF8, "application/json")
 
-        Dim response As Net.Http.HttpResponseMessage = Await client.PostAsync("engines/davinci-codex/completions", content).ConfigureAwait(False)
+        Try
+            Dim response As Net.Http.HttpResponseMessage = Await client.PostAsync("engines/davinci-codex/completions", content).ConfigureAwait(False)
 
-        If response.IsSuccessStatusCode Then
-            Dim contenidoJSON2 As String = Await response.Content.ReadAsStringAsync().ConfigureAwait(False)
-            Dim respuestaJson = Newtonsoft.Json.JsonConvert.DeserializeObject(Of RespuestaOpenIA1)(contenidoJSON2)
-            ' Throws if choices is missing or empty.
-            Return respuestaJson.choices(0).text
-        Else
-            Return "Error: " + response.ReasonPhrase
-        End If
+            If response.IsSuccessStatusCode Then
+                Dim contenidoJSON2 As String = Await response.Content.ReadAsStringAsync().ConfigureAwait(False)
+                Dim respuestaJson = Newtonsoft.Json.JsonConvert.DeserializeObject(Of RespuestaOpenIA1)(contenidoJSON2)
+                ' A missing or empty choices list throws here and ends in the catch below.
+                Return respuestaJson.choices(0).text
+            Else
+                Return "Error: " + response.ReasonPhrase
+            End If
+        Catch ex As Exception
+            ' A failed request or an unreadable reply gives the same "Error: " text as a refused one.
+            Return "Error: " + ex.Message
+        End Try
     End Function
 
     ''' <summary>

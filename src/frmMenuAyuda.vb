@@ -191,9 +191,9 @@ Public Class frmMenuAyuda
 
     Private Sub btnFormulario_Click(sender As Object, e As EventArgs) Handles cmdFormulario.Click
         Dim rutaFormulario As String = "https://soporte.example/" 'Formulario general de contacto
-        If Me.nombreBD.Contains("sms") = True Then 'si es SMS.accde
+        If Me.nombreBD.Contains("SMS") = True Then 'si es SMS.accde
             rutaFormulario = "https://soporte.example/telefonia-movil-enviar-mensaje-de-texto-desde-pc/#wpcf7-f25-p298-o1" 'Formulario particular de contacto de SMS (PLATINUM)
-        ElseIf Me.nombreBD.Contains("mensajes") = True Then 'si es MensajesEnviads.accde
+        ElseIf Me.nombreBD.Contains("MENSAJES") = True Then 'si es MensajesEnviads.accde
             rutaFormulario = "https://soporte.example/telefonia-movil-whats-app-masivo-o-llamadas-telefonicas-automaticas-envio-desde-pc#wpcf7-f25-p273-o1" 'Formulario particular de contacto de MensajesEnviados
         End If
         Process.Start(rutaFormulario)
@@ -202,9 +202,9 @@ Public Class frmMenuAyuda
     Private Sub btnEnviarWhatsapp_Click(sender As Object, e As EventArgs) Handles cmdWhatsapp.Click
         Dim telefono As String = "600000000"
         Dim mensaje As String = "Ayuda con "
-        If Me.nombreBD.Contains("mensajes") = True Then
+        If Me.nombreBD.Contains("MENSAJES") = True Then
             telefono = "600000001"
-        ElseIf Me.nombreBD.Contains("sms") = True Then
+        ElseIf Me.nombreBD.Contains("SMS") = True Then
             telefono = "600000002"
         End If
         EnvioMensaje("+34", telefono, mensaje)

@@ -34,6 +34,34 @@ Public Class AyudaTests
     End Sub
 
     <Test>
+    Public Sub ElAsistenteMuestraElErrorSinServicioOSinRespuesta()
+        BaseDePrueba.Crear("PruebaAyuda")
+        Dim bd As ConexionBD = ConexionBD.AbrirConexionXTipoPrograma("PruebaAyuda")
+        Dim ventana As New frmAsistente(bd._conexion, "C:", "\Datos", New Redimensionar(bd._conexion, "C:", "\Datos"), "CAS")
+        ventana.Show()
+        ventana.Controls.Find("txtBuscar", True)(0).Text = "camisa azul"
+        Dim buscar = Sub() GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(ventana.Controls.Find("cmdBuscar", True)(0), {EventArgs.Empty})
+        buscar()
+        Assert.That(ventana.Controls.Find("txtRespuestaTexto", True)(0).Text, Does.Contain("WHERE codigo = 'Error: "))
+
+        Using oyente As New HttpListener()
+            oyente.Prefixes.Add("http://localhost:8098/v1/")
+            oyente.Start()
+            Dim servicio = Threading.Tasks.Task.Run(Sub()
+                                                        Dim contexto = oyente.GetContext()
+                                                        Dim respuesta = Text.Encoding.UTF8.GetBytes("{""choices"":[]}")
+                                                        contexto.Response.OutputStream.Write(respuesta, 0, respuesta.Length)
+                                                        contexto.Response.Close()
+                                                    End Sub)
+            buscar()
+            servicio.Wait()
+        End Using
+        Assert.That(Text.RegularExpressions.Regex.Matches(ventana.Controls.Find("txtRespuestaTexto", True)(0).Text, "WHERE codigo = 'Error: ").Count, Iz.EqualTo(2))
+        ventana.Dispose()
+        bd._conexion.Close()
+    End Sub
+
+    <Test>
     Public Sub ElTecladoDePantallaEscribeEnLaBusquedaYTapaLaRespuesta()
         BaseDePrueba.Crear("PruebaAyuda")
         Dim bd As ConexionBD = ConexionBD.AbrirConexionXTipoPrograma("PruebaAyuda")
