@@ -1175,9 +1175,9 @@ Public Class frmDiseñoEtiqueta
 #Region "ImprimirUnaColumna"
     ''' <summary>
     ''' Turns a separated list of numbers into raw characters and sends them straight to the named
-    ''' printer. A part is taken only while UBound of the split exceeds its index, and the fifth
-    ''' part is taken when UBound is at least 4. For example, with three parts UBound is 2, so char1
-    ''' and char2 are filled. Any part left empty goes through Val to 0 and is sent as Chr(0).
+    ''' printer. A part is taken when UBound of the split reaches its index. For example, with
+    ''' three parts UBound is 2, so char1 to char3 are filled. Any part left empty goes through Val
+    ''' to 0 and is sent as Chr(0).
     ''' </summary>
     Public Sub CortarTicket(ByVal impresora As String, ByVal secuencia As String, ByVal puerto As String)
         'Cortar ticket
@@ -1187,10 +1187,10 @@ Public Class frmDiseñoEtiqueta
         Dim char4 As String = ""
         Dim char5 As String = ""
 
-        If UBound(Split(secuencia, A.cd188035d643df823d8061b07a78f90de.cb12915521fa73a8e06a79dd9cbd913ee(5522))) > 0 Then char1 = Split(secuencia, A.cd188035d643df823d8061b07a78f90de.cb12915521fa73a8e06a79dd9cbd913ee(5522))(0)
-        If UBound(Split(secuencia, A.cd188035d643df823d8061b07a78f90de.cb12915521fa73a8e06a79dd9cbd913ee(5522))) > 1 Then char2 = Split(secuencia, A.cd188035d643df823d8061b07a78f90de.cb12915521fa73a8e06a79dd9cbd913ee(5522))(1)
-        If UBound(Split(secuencia, A.cd188035d643df823d8061b07a78f90de.cb12915521fa73a8e06a79dd9cbd913ee(5522))) > 2 Then char3 = Split(secuencia, A.cd188035d643df823d8061b07a78f90de.cb12915521fa73a8e06a79dd9cbd913ee(5522))(2)
-        If UBound(Split(secuencia, A.cd188035d643df823d8061b07a78f90de.cb12915521fa73a8e06a79dd9cbd913ee(5522))) > 3 Then char4 = Split(secuencia, A.cd188035d643df823d8061b07a78f90de.cb12915521fa73a8e06a79dd9cbd913ee(5522))(3)
+        If UBound(Split(secuencia, A.cd188035d643df823d8061b07a78f90de.cb12915521fa73a8e06a79dd9cbd913ee(5522))) >= 0 Then char1 = Split(secuencia, A.cd188035d643df823d8061b07a78f90de.cb12915521fa73a8e06a79dd9cbd913ee(5522))(0)
+        If UBound(Split(secuencia, A.cd188035d643df823d8061b07a78f90de.cb12915521fa73a8e06a79dd9cbd913ee(5522))) >= 1 Then char2 = Split(secuencia, A.cd188035d643df823d8061b07a78f90de.cb12915521fa73a8e06a79dd9cbd913ee(5522))(1)
+        If UBound(Split(secuencia, A.cd188035d643df823d8061b07a78f90de.cb12915521fa73a8e06a79dd9cbd913ee(5522))) >= 2 Then char3 = Split(secuencia, A.cd188035d643df823d8061b07a78f90de.cb12915521fa73a8e06a79dd9cbd913ee(5522))(2)
+        If UBound(Split(secuencia, A.cd188035d643df823d8061b07a78f90de.cb12915521fa73a8e06a79dd9cbd913ee(5522))) >= 3 Then char4 = Split(secuencia, A.cd188035d643df823d8061b07a78f90de.cb12915521fa73a8e06a79dd9cbd913ee(5522))(3)
         If UBound(Split(secuencia, A.cd188035d643df823d8061b07a78f90de.cb12915521fa73a8e06a79dd9cbd913ee(5522))) >= 4 Then char5 = Split(secuencia, A.cd188035d643df823d8061b07a78f90de.cb12915521fa73a8e06a79dd9cbd913ee(5522))(4)
 
         RawPrinterHelper.SendStringToPrinter(impresora, Chr(CInt(Val(char1))) & Chr(CInt(Val(char2))) & Chr(CInt(Val(char3))) & Chr(CInt(Val(char4))) & Chr(CInt(Val(char5))))

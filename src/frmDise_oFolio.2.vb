@@ -125,8 +125,8 @@ Partial Public Class frmDiseñoFolio
 
         ' The key passed to Colorear is the assembly name, a space and the full type name.
         Me.colores = New Colorear(conexion, Me.disco, Me.procesador, System.Reflection.Assembly.GetExecutingAssembly().GetName().Name + " " + Me.GetType.ToString)
-        Me.restriccionPaso = True
         Call colores.ColorearFormulario(Me)
+        Me.restriccionPaso = True
 
         ' Resizes against the primary screen's working area. anchoForm and altoForm then record
         ' the size after the resize.

@@ -48,16 +48,16 @@ Partial Public Class frmDiseñoFolio
             End If
 
             ' Two different status values both turn the notice on and take its text from a second
-            ' column, which CType converts to String.
+            ' column; a null text gives an empty notice.
             If lector.Item(qSql(26108)) = qSql(8935) Then
                 bolmostraravisomigracion = True
-                strTextoMigracion = CType(lector.Item(qSql(26131)), String)
+                strTextoMigracion = lector.Item(qSql(26131)).ToString
             End If
 
             If lector.Item(qSql(26108)) = qSql(4383) Then
 
                 bolmostraravisomigracion = True
-                strTextoMigracion = CType(lector.Item(qSql(26131)), String)
+                strTextoMigracion = lector.Item(qSql(26131)).ToString
 
 
             End If

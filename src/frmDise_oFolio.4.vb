@@ -489,7 +489,7 @@ Partial Public Class frmDiseñoFolio
     ''' <summary>
     ''' Switching the name line on shows the line, adds one to n_lineas, and adds the line's height
     ''' to altura_prod_etiq. For example, with a 20-pixel line, 0 becomes 20. It also reveals the
-    ''' printer choice. Switching the line off only hides it.
+    ''' printer choice. Switching the line off hides it and takes both back.
     ''' </summary>
     Private Sub bt_on_nombre_CambiaValor() Handles bt_on_nombre.CambiaValor
 
@@ -506,6 +506,8 @@ Partial Public Class frmDiseñoFolio
 
         Else
             txtLinea_nombre.Visible = False
+            n_lineas -= 1
+            altura_prod_etiq = altura_prod_etiq - txtLinea_nombre.Height
         End If
 
         ' This check runs on every toggle, whether the line was switched on or off.

@@ -20,7 +20,8 @@ Partial Public Class frmDiseñoFolio
     Dim unidades_filaTalla As Integer
     ''' <summary>
     ''' Holds the accumulated height for the row that the size and colour lines share; it grows by
-    ''' one txtLinea_talla height when the first of those two lines appears.
+    ''' one txtLinea_talla height when the first of those two lines appears and shrinks by it when
+    ''' the last of them is switched off.
     ''' </summary>
     Dim alto_ocupado_talla As Integer
     ''' <summary>
@@ -31,8 +32,8 @@ Partial Public Class frmDiseñoFolio
 
     ''' <summary>
     ''' Switching on shows the size line, increments the line counter and reveals the printer
-    ''' controls. Switching off only hides the line and leaves the counters and printer controls as
-    ''' they were.
+    ''' controls. Switching off hides the line and gives back the row height if colour is hidden too;
+    ''' the line counter and printer controls stay as they were.
     ''' </summary>
     Private Sub bt_on_talla_CambiaValor() Handles bt_on_talla.CambiaValor
         If bt_on_talla.Valor Then
@@ -49,6 +50,9 @@ Partial Public Class frmDiseñoFolio
 
         Else
             Me.txtLinea_talla.Visible = False
+            If Me.txtLinea_color.Visible = False Then
+                Me.alto_ocupado_talla -= Me.txtLinea_talla.Height
+            End If
         End If
 
         ' Brings the save button back after an edit when situacion matches; in any other state the
@@ -72,6 +76,9 @@ Partial Public Class frmDiseñoFolio
             Me.panel_impresoras.Visible = True
         Else
             Me.txtLinea_color.Visible = False
+            If Me.txtLinea_talla.Visible = False Then
+                Me.alto_ocupado_talla -= Me.txtLinea_talla.Height
+            End If
         End If
 
         If situacion = Ficheros.ACiento("19378") Then

@@ -16,8 +16,8 @@ Partial Public Class frmDiseñoFolio
         ' branch writes its flags straight into the DataRow.
         Dim _sentencia As String = "", _codigo As String, _nombre As String, _talla As String, _color As String, _pvp As String
         Dim _nombre_neg As String, _tala_neg As String, _color_neg As String, _pvp_neg As String, _cod_bar_neg As String
-        ' These integers are assigned from text boxes by implicit conversion, so non-numeric text
-        ' makes the assignment throw instead of giving 0 as Val does in the other branch.
+        ' These integers take Val of their text boxes, as the other branch does, so an empty or
+        ' non-numeric box gives 0.
         Dim iAltoPapel As Integer, iAnchoPapel As Integer, iEtiXCol As Integer, iEtiXFila As Integer
         Dim iAltoEtiqueta As Integer, iAnchoEtiqueta As Integer, iMargenIzquierdo As Integer, iMargenArriba As Integer
         Dim iEspacioHorizontal As Integer, iEspacioVertical As Integer, igiro As Integer, isaltopagina As Integer
@@ -66,11 +66,11 @@ Partial Public Class frmDiseñoFolio
 
             Fila.Item("num_codigo_etiqueta") = _codigo_etiqueta
 
-            ' An empty name shows fcr_no_nombre_etiqueta but does not stop the save;
-            ' nombre_etiqueta is simply left unset in the new row.
+            ' An empty name shows fcr_no_nombre_etiqueta and stops the save, leaving the form open.
             If txt_nombreetiqueta.Text = "" Then
 
                 MsgBox(fcr_no_nombre_etiqueta)
+                Exit Sub
 
             Else
 
@@ -308,24 +308,24 @@ Partial Public Class frmDiseñoFolio
             Else
                 _cod_bar_neg = fcr_apagado
             End If
-            iAltoPapel = txt_altopapel.Text
-            iAnchoPapel = txt_anchopapel.Text
-            iEtiXCol = txt_etixcol.Text
-            iEtiXFila = txt_etiqxfila.Text
+            iAltoPapel = Val(txt_altopapel.Text)
+            iAnchoPapel = Val(txt_anchopapel.Text)
+            iEtiXCol = Val(txt_etixcol.Text)
+            iEtiXFila = Val(txt_etiqxfila.Text)
 
-            iAltoEtiqueta = txt_altoetiqueta.Text
-            iAnchoEtiqueta = txt_anchoetiqueta.Text
+            iAltoEtiqueta = Val(txt_altoetiqueta.Text)
+            iAnchoEtiqueta = Val(txt_anchoetiqueta.Text)
 
-            iMargenIzquierdo = txt_a.Text
-            iMargenArriba = txt_b.Text
+            iMargenIzquierdo = Val(txt_a.Text)
+            iMargenArriba = Val(txt_b.Text)
 
             ' Here txt_c to txt_f feed iEspacioHorizontal, iEspacioVertical, igiro and
             ' isaltopagina, whereas the other branch stores the same boxes as etiquetaxcol,
             ' etiqyxfila, margencolsuperior and margencolinferior.
-            iEspacioHorizontal = txt_c.Text
-            iEspacioVertical = txt_d.Text
-            igiro = txt_e.Text
-            isaltopagina = txt_f.Text
+            iEspacioHorizontal = Val(txt_c.Text)
+            iEspacioVertical = Val(txt_d.Text)
+            igiro = Val(txt_e.Text)
+            isaltopagina = Val(txt_f.Text)
 
             ' Each value is wrapped in single quotes and followed by fcr_comilla, with fcr_comma
             ' in front of every value after the first. The order of these appends is the value

@@ -156,11 +156,12 @@ Partial Public Class frmDiseñoFolio
         Dim objfuente_cb As Font = New Font(Fuente_Texto, Tam_folioputy, FontStyle.Regular)
         Dim objfuente_cb_negrita As Font = New Font(Fuente_Texto, Tam_folioputy, FontStyle.Bold)
         ' From here on x is the vertical position of the current line, starting one text-line
-        ' height down.
-        x = objfuente.GetHeight(ev.Graphics)
+        ' height below the top margin.
+        x = x + objfuente.GetHeight(ev.Graphics)
         ' Bputy counts price lines drawn, so the loop ends once the total is reached. With 14
-        ' labels and 3 across it runs 5 bands, the last holding 2.
-        While Bputy < etiquetas_por_fila
+        ' labels and 3 across it runs 5 bands, the last holding 2. With no labels across nothing
+        ' is drawn.
+        While Bputy < etiquetas_por_fila And etiquetas_porcol > 0
 
             xputy = 0 + aA    'margen izquierdo
             For Aputy = 1 To etiquetas_porcol
@@ -282,6 +283,10 @@ Partial Public Class frmDiseñoFolio
         ' Only one page is produced; bands that run past the bottom of the page are not carried to
         ' a second sheet.
         ev.HasMorePages = False 'ejemplo si la impresion es una pagina se pone esta instruccion para que no se salga una hoja en bla
+        objfuente.Dispose()
+        objfuente_negrita.Dispose()
+        objfuente_cb.Dispose()
+        objfuente_cb_negrita.Dispose()
 
     End Sub
 

@@ -772,6 +772,7 @@ Public Class frmDiseñoGondola
             linea = linea & "YLINECOD=" & tam_nm & " "
             linea = linea & "doc_Comparacion=" & alineaCodigoBarras & " "
             linea = linea & "CORTE=" & linea_corte & " "
+            linea = linea & "NOMBRE_IMPRESORA=" & impresoraElegida & " "
             ' The Where clause is built from the hidden key label; a key of "12" gives " Where
             ' CODIGO_ETIQUETA=12".
             conexionBase.Update_BD_Local(Chr(67) & Chr(80) & Chr(95) & Chr(77) & Chr(79) & Chr(68) & Chr(69) & Chr(76) & Chr(79), linea, "", False, " Where CODIGO_ETIQUETA=" & Val(lb_codigoetiqueta.Text) & "", False, "", "", "", -1)
