@@ -176,10 +176,10 @@ Public Class frmImprimirProductos
     ''' </summary>
     Public Shared ReadOnly Property Instance(conexion As OleDbConnection, disco As String, proc As String, tamaño As Redimensionar, idiomaTrad As String, ByVal posicion As Point, ByVal dimensiones As Size, _codProducto As Integer) As frmImprimirProductos
         Get
-            ' First call creates the window with the given arguments; later calls only bring the
-            ' existing window forward and ignore every argument, including a different product
-            ' code.
-            If m_vb Is Nothing Then
+            ' First call, or a call after the window was closed, creates the window with the given
+            ' arguments; later calls only bring the open window forward and ignore every argument,
+            ' including a different product code.
+            If m_vb Is Nothing OrElse m_vb.IsDisposed Then
                 m_vb = New frmImprimirProductos(conexion, disco, proc, tamaño, idiomaTrad, posicion, dimensiones, _codProducto)
             Else
                 m_vb.Activate()
@@ -352,7 +352,7 @@ Public Class frmImprimirProductos
         ' null.
         Dim conceptos As String = "SELECT MONEDA FROM EMPRESA"
         If nombreBD.Contains("QS_A00000548F051") Or nombreBD.Contains("QS_J10421G25I1642") Or nombreBD.Contains("QS_K45783M25L610") Then
-            conceptos = "SELECT MONEDA_BASE FROM EMPRESA"
+            conceptos = "SELECT MONEDA_BASE as MONEDA FROM EMPRESA"
         End If
         Dim readerr As DataTableReader = miconexion.ConsultaBD_DataTableReader(conceptos)
         If readerr.Read = True Then
@@ -391,7 +391,7 @@ Public Class frmImprimirProductos
             ' A null printer type becomes an empty string, which sends the Button1 handler down
             ' the general paper path.
             tipo_impresora = IIf(IsDBNull(tablaal("tipoImpresora")), "", tablaal("tipoImpresora"))
-            Dim lvcodigo As Integer = IIf(IsDBNull(tablaal("")), 0, tablaal("CODIGO"))
+            Dim lvcodigo As Integer = IIf(IsDBNull(tablaal("CODIGO")), 0, tablaal("CODIGO"))
             Dim lvnombreetiqueta As String = IIf(IsDBNull(tablaal("NOMBRE")), "", tablaal("NOMBRE"))
 
             ' Each Ver_ column turns a flag on only when its value equals "1"; any other value, or
@@ -466,12 +466,12 @@ Public Class frmImprimirProductos
                 If tablaal("Ver_CodigoBarras") = "1" Then lvcodigobarrascent = True
             End If
 
-            Dim lva As Integer = IIf(IsDBNull(tablaal("")), 0, tablaal(""))
-            Dim lvb As Integer = IIf(IsDBNull(tablaal("")), 0, tablaal(""))
-            Dim lvc As Integer = IIf(IsDBNull(tablaal("")), 0, tablaal(""))
-            Dim lvd As Integer = IIf(IsDBNull(tablaal("")), 0, tablaal(""))
-            Dim lve As Integer = IIf(IsDBNull(tablaal("")), 0, tablaal(""))
-            Dim lvf As Integer = IIf(IsDBNull(tablaal("")), 0, tablaal(""))
+            Dim lva As Integer = IIf(IsDBNull(tablaal("A")), 0, tablaal("A"))
+            Dim lvb As Integer = IIf(IsDBNull(tablaal("B")), 0, tablaal("B"))
+            Dim lvc As Integer = IIf(IsDBNull(tablaal("C")), 0, tablaal("C"))
+            Dim lvd As Integer = IIf(IsDBNull(tablaal("D")), 0, tablaal("D"))
+            Dim lve As Integer = IIf(IsDBNull(tablaal("E")), 0, tablaal("E"))
+            Dim lvf As Integer = IIf(IsDBNull(tablaal("F")), 0, tablaal("F"))
             Dim lvfilas As Integer = IIf(IsDBNull(tablaal("FILAS")), 0, tablaal("FILAS"))
             ' A null column count defaults to 1, which makes the Button1 handler use the
             ' single-column PrintPage handler.
@@ -480,8 +480,8 @@ Public Class frmImprimirProductos
             Dim lvanchoetiqueta As Integer = IIf(IsDBNull(tablaal("ANCHO_ETIQUETA")), 0, tablaal("ANCHO_ETIQUETA"))
             Dim lvaltopapel As Integer = IIf(IsDBNull(tablaal("ALTO_PAPEL")), 0, tablaal("ALTO_PAPEL"))
             Dim lvanchopapel As Integer = IIf(IsDBNull(tablaal("ANCHO_PAPEL")), 0, tablaal("ANCHO_PAPEL"))
-            Dim cImpresora As String = IIf(IsDBNull(tablaal("IMPRESORA")), 0, tablaal("IMPRESORA"))
-            Dim lvfecha As Date = IIf(IsDBNull(tablaal("")), DateTime.Now, tablaal(""))
+            Dim cImpresora As String = IIf(IsDBNull(tablaal("IMPRESORA")), "", tablaal("IMPRESORA"))
+            Dim lvfecha As Date = IIf(IsDBNull(tablaal("FECHA")), DateTime.Now, tablaal("FECHA"))
 
             ' The Etiqueta is rebuilt on every selection, so pWriter always reflects the combo's
             ' current entry when one was found.

@@ -28,4 +28,43 @@ Public Class ImprimirProductosTests
         bd._conexion.Close()
     End Sub
 
+    <Test>
+    Public Sub ElegirUnDisenoPreparaSuImpresora()
+        BaseDePrueba.Crear("PruebaProducto")
+        Dim bd As ConexionBD = ConexionBD.AbrirConexionXTipoPrograma("PruebaProducto")
+        bd.GrabacionBD("INSERT INTO ARTICULOS (CODIGO, NOMBRE, REFERENCIA, PVP) VALUES (7, 'Camisa', '8412345678905', '19,90')")
+        bd.GrabacionBD("INSERT INTO ETIQUETAS (ID_Etiqueta, CODIGO, NOMBRE, COLUMNAS, Ver_Nombre, IMPRESORA) VALUES (1, 2, 'Oblea', 2, '1', 'Mostrador')")
+        bd.GrabacionBD("INSERT INTO ETIQUETAS (ID_Etiqueta, CODIGO, NOMBRE, COLUMNAS) VALUES (2, 1, 'Colgante', 1)")
+        Dim ventana As New frmImprimirProductos(bd._conexion, "C:", "\Datos", New Redimensionar(bd._conexion, "C:", "\Datos"), "CAS", New Drawing.Point(0, 0), New Drawing.Size(800, 600), 7)
+        ventana.Show()
+        Dim disenos As ComboBox = ventana.Controls.Find("cmbEtiquetas", True)(0)
+        Dim etiqueta = Function() GetType(frmImprimirProductos).GetField("pWriter", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(ventana)
+
+        disenos.SelectedIndex = 1
+        Assert.That({etiqueta().Codigo, etiqueta().Impresora, etiqueta().Columnas, etiqueta().Nombre}, Iz.EqualTo({"2", "Mostrador", 2, True}))
+        disenos.SelectedIndex = 0
+        Assert.That({etiqueta().Codigo, etiqueta().Impresora}, Iz.EqualTo({"1", ""}))
+        ventana.Dispose()
+        bd._conexion.Close()
+    End Sub
+
+    <Test>
+    Public Sub UnaVentanaCerradaSeAbreDeNuevoConLaMonedaBase()
+        BaseDePrueba.Crear("QS_A00000548F051")
+        Dim bd As ConexionBD = ConexionBD.AbrirConexionXTipoPrograma("QS_A00000548F051")
+        bd.GrabacionBD("INSERT INTO EMPRESA (MONEDA, MONEDA_BASE) VALUES ('EUR', 'USD')")
+        Dim abrir = Function() frmImprimirProductos.Instance(bd._conexion, "C:", "\Datos", New Redimensionar(bd._conexion, "C:", "\Datos"), "CAS", New Drawing.Point(0, 0), New Drawing.Size(800, 600), 7)
+        Dim primera As frmImprimirProductos = abrir()
+        primera.Show()
+        Assert.That(GetType(frmImprimirProductos).GetField("moneda", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(primera), Iz.EqualTo("USD"))
+        primera.Close()
+
+        Dim segunda As frmImprimirProductos = abrir()
+        Assert.That(segunda.IsDisposed, Iz.False)
+        segunda.Show()
+        Assert.That(segunda.Visible)
+        segunda.Close()
+        bd._conexion.Close()
+    End Sub
+
 End Class
