@@ -880,8 +880,8 @@ Public Class frmDiseñoGondola
     ''' <summary>
     ''' Splits secuencia on a separator character and takes up to five tokens. Each token is turned
     ''' into one character by Val then Chr, and the five characters are sent raw to the printer.
-    ''' Absent tokens stay empty and become Chr(0). "1 2 3 4 5" sends codes 1 to 5. A single token
-    ''' "7" leaves UBound at 0, so all five characters are Chr(0).
+    ''' Absent tokens stay empty and become Chr(0). "1 2 3 4 5" sends codes 1 to 5, and a single
+    ''' token "7" sends code 7 and four Chr(0).
     ''' </summary>
     Public Sub CortarTicket(ByVal impresora As String, ByVal secuencia As String, ByVal puerto As String)
         Dim xx As String = ""
@@ -890,16 +890,16 @@ Public Class frmDiseñoGondola
         Dim xxxxx As String = ""
         Dim xxxxxx As String = ""
 
-        If UBound(Split(secuencia, Chr(32))) > 0 Then
+        If UBound(Split(secuencia, Chr(32))) >= 0 Then
             xx = Split(secuencia, Chr(32))(0)
         End If
-        If UBound(Split(secuencia, Chr(32))) > 1 Then
+        If UBound(Split(secuencia, Chr(32))) >= 1 Then
             xxx = Split(secuencia, Chr(32))(1)
         End If
-        If UBound(Split(secuencia, Chr(32))) > 2 Then
+        If UBound(Split(secuencia, Chr(32))) >= 2 Then
             xxxx = Split(secuencia, Chr(32))(2)
         End If
-        If UBound(Split(secuencia, Chr(32))) > 3 Then
+        If UBound(Split(secuencia, Chr(32))) >= 3 Then
             xxxxx = Split(secuencia, Chr(32))(3)
         End If
         If UBound(Split(secuencia, Chr(32))) < 4 Then

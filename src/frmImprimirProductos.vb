@@ -702,10 +702,10 @@ Public Class frmImprimirProductos
 
         ' The sequence is split on commas into at most five values; any slot left empty becomes
         ' Val("") = 0, so five characters are always sent.
-        If UBound(Split(secuencia, ",")) > 0 Then cval1 = Split(secuencia, ",")(0)
-        If UBound(Split(secuencia, ",")) > 1 Then cval2 = Split(secuencia, ",")(1)
-        If UBound(Split(secuencia, ",")) > 2 Then cval3 = Split(secuencia, ",")(2)
-        If UBound(Split(secuencia, ",")) > 3 Then cval4 = Split(secuencia, ",")(3)
+        If UBound(Split(secuencia, ",")) >= 0 Then cval1 = Split(secuencia, ",")(0)
+        If UBound(Split(secuencia, ",")) >= 1 Then cval2 = Split(secuencia, ",")(1)
+        If UBound(Split(secuencia, ",")) >= 2 Then cval3 = Split(secuencia, ",")(2)
+        If UBound(Split(secuencia, ",")) >= 3 Then cval4 = Split(secuencia, ",")(3)
         If UBound(Split(secuencia, ",")) >= 4 Then cval5 = Split(secuencia, ",")(4)
 
         ' Each value is read as a decimal number and turned into one character with Chr, and the

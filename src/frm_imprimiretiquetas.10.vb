@@ -4,8 +4,8 @@
 ' the Etiqueta settings in et, and attaches the small-label page handler before printing. The
 ' large-label handler draws the same data in one centred column. Both page handlers map a running
 ' label index, kept in the field ed, back to its row and draw only the parts that et switches on.
-' Most removal handlers delete one row index from both grids, which relies on the grids holding
-' matching rows at matching indexes.
+' grid_seleccion_2 holds one row per unit, in the order of the product rows of grid_seleccion, so
+' the removal handlers take a product row with its units, or a unit with one off its product.
 Imports System.Configuration
 Imports System.Drawing.Printing
 
@@ -20,15 +20,15 @@ Partial Public Class frm_imprimiretiquetas
     ''' </summary>
     Dim et As Etiqueta
     ''' <summary>
-    ''' Copy of the label total, used as the bound of the print loop.
+    ''' Copy of the label total; the job is printed only while veces_imprimir is below it.
     ''' </summary>
     Dim tot_tallas As Integer
     ''' <summary>
-    ''' Sum of all copy counts; it sets how many labels one page event draws.
+    ''' Sum of all copy counts; the page events draw labels until ed reaches it.
     ''' </summary>
     Dim tot_etiquetas As Integer
     ''' <summary>
-    ''' Counts print calls and keeps its value across calls, so the print loop resumes from it.
+    ''' Counts print calls and keeps its value across calls.
     ''' </summary>
     Dim veces_imprimir As Integer
     ''' <summary>
@@ -42,7 +42,7 @@ Partial Public Class frm_imprimiretiquetas
     Dim cod_barras As String
 
     ''' <summary>
-    ''' Draws all labels in two columns on one page, using a 9-point text font and a 20-point
+    ''' Draws the labels in two columns, page after page, using a 9-point text font and a 20-point
     ''' barcode font, both named in settings.
     ''' </summary>
     Private Sub imprimeretiquetaspequenias_pagina(sender As Object, e As System.Drawing.Printing.PrintPageEventArgs)
@@ -62,9 +62,9 @@ Partial Public Class frm_imprimiretiquetas
         Dim ycontpar As Single = 5
         Dim ycontimpar As Single = 5
 
-        ' Every label is drawn inside this one event, and e.HasMorePages is never set, so the
-        ' whole batch goes to a single page.
-        While contaux <= tot_etiquetas
+        ' Labels are drawn from ed on until the total is reached or the page is full; a full page
+        ' asks for another one, which goes on from ed.
+        While ed < tot_etiquetas
 
             Dim tallas As Integer = 0
             ' Finds the row for label ed by adding copy counts until the running sum passes ed.
@@ -107,6 +107,7 @@ Partial Public Class frm_imprimiretiquetas
                 x = 0
                 y = ycontimpar
             End If
+            Dim inicio As Single = y
 
             ' Each enabled line is drawn at y. Then both the local y and the running total of the
             ' current column move down by the line's measured height.
@@ -213,11 +214,21 @@ Partial Public Class frm_imprimiretiquetas
             x = 0
             contaux = contaux + 1
             ed += 1
+            ' When the next label's column has no room for another label of this height, the rest
+            ' go on a new page.
+            If ed < tot_etiquetas And IIf(contaux Mod 2 = 0, ycontpar, ycontimpar) + (y - inicio) > e.PageSettings.PrintableArea.Height Then
+                e.HasMorePages = True
+                Exit While
+            End If
 
         End While
 
         ' A final line is drawn 50 units below the bottom of the left column.
         e.Graphics.DrawString(ConfigurationSettings.AppSettings("EMPTY"), fuente, Brushes.Black, 0, ycontimpar + 50)
+        fuente.Dispose()
+        f_b.Dispose()
+        cb.Dispose()
+        cb_b.Dispose()
 
     End Sub
 
@@ -250,7 +261,8 @@ Partial Public Class frm_imprimiretiquetas
         Dim ycontpar As Single = 5
         Dim ycontimpar As Single = 5
 
-        While contaux <= tot_etiquetas
+        While ed < tot_etiquetas
+            Dim inicio As Single = y
 
             Dim tallas As Integer = 0
             For c As Integer = 0 To grid_seleccion.Rows.Count - 1
@@ -349,6 +361,11 @@ Partial Public Class frm_imprimiretiquetas
             x = 0
             contaux = contaux + 1
             ed += 1
+            ' As in the two-column layout, a label that no longer fits goes on a new page.
+            If ed < tot_etiquetas And y + (y - inicio) > e.PageSettings.PrintableArea.Height Then
+                e.HasMorePages = True
+                Exit While
+            End If
 
         End While
 
@@ -359,7 +376,7 @@ Partial Public Class frm_imprimiretiquetas
 
     ''' <summary>
     ''' Totals the copy counts, sets the printer from et, attaches the small-label page handler and
-    ''' prints. The form is closed inside the loop.
+    ''' prints once. The form is closed after the job.
     ''' </summary>
     Private Sub imprimeretiquetas_pagina(sender As Object, e As System.EventArgs)
 
@@ -377,9 +394,10 @@ Partial Public Class frm_imprimiretiquetas
 
         tot_tallas = tot_etiquetas
 
-        ' Runs while veces_imprimir is below the label total. Each pass prints, clears the shared
-        ' instancia, resets n_etiquetas, closes the form and counts the pass.
-        While veces_imprimir < tot_tallas
+        ' The page handler draws every label, page after page, so the job is printed once, from
+        ' the first label; then the shared instancia is cleared, n_etiquetas reset and the form
+        ' closed.
+        If veces_imprimir < tot_tallas Then
 
             pd.PrinterSettings.PrinterName = et.Impresora
 
@@ -387,6 +405,7 @@ Partial Public Class frm_imprimiretiquetas
             ' in this method.
             AddHandler pd.PrintPage, AddressOf imprimeretiquetaspequenias_pagina
 
+            ed = 0
             pd.Print()
             instancia = Nothing
             n_etiquetas = 0
@@ -394,7 +413,7 @@ Partial Public Class frm_imprimiretiquetas
             Me.Close()
             veces_imprimir += 1
 
-        End While
+        End If
 
     End Sub
 
@@ -412,10 +431,10 @@ Partial Public Class frm_imprimiretiquetas
         ' RowIndex -1 is the header row, so header clicks are ignored.
         If e.RowIndex > -1 Then
 
-            ' Only a click in the column named by the "col_eliminar" setting deletes a row, and
-            ' only from grid_seleccion_2.
+            ' Only a click in the column named by the "col_eliminar" setting deletes a row: one
+            ' unit, taken off its product row too.
             If e.ColumnIndex = grid_seleccion_2.Columns(ConfigurationSettings.AppSettings("col_eliminar")).Index Then
-                grid_seleccion_2.Rows.RemoveAt(e.RowIndex)
+                QuitarEtiqueta(e.RowIndex)
             End If
 
         End If
@@ -423,16 +442,15 @@ Partial Public Class frm_imprimiretiquetas
     End Sub
 
     ''' <summary>
-    ''' A click in the column named by the "col_eliminar_2" setting removes that index from both
-    ''' grids, keeping them row-for-row in step.
+    ''' A click in the column named by the "col_eliminar_2" setting removes that product row and its
+    ''' units in grid_seleccion_2.
     ''' </summary>
     Private Sub grid_seleccion_CellClick(sender As Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles grid_seleccion.CellClick
 
         If e.RowIndex > -1 Then
 
             If e.ColumnIndex = grid_seleccion.Columns(ConfigurationSettings.AppSettings("col_eliminar_2")).Index Then
-                grid_seleccion.Rows.RemoveAt(e.RowIndex)
-                grid_seleccion_2.Rows.RemoveAt(e.RowIndex)
+                QuitarProducto(e.RowIndex)
             End If
 
         End If
@@ -441,30 +459,58 @@ Partial Public Class frm_imprimiretiquetas
     End Sub
 
     ''' <summary>
-    ''' A double click on any data cell of grid_seleccion removes the same index from both grids.
+    ''' A double click on any data cell of grid_seleccion removes that product row and its units.
     ''' </summary>
     Private Sub grid_seleccion_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles grid_seleccion.CellDoubleClick
         If e.RowIndex > -1 Then
 
-            grid_seleccion.Rows.RemoveAt(e.RowIndex)
-            grid_seleccion_2.Rows.RemoveAt(e.RowIndex)
+            QuitarProducto(e.RowIndex)
 
         End If
     End Sub
 
     ''' <summary>
-    ''' A double click on cell content in grid_seleccion_2 removes the same index from both grids,
-    ''' matching the grid_seleccion double click.
+    ''' A double click on cell content in grid_seleccion_2 removes that unit, as its delete column does.
     ''' </summary>
     Private Sub grid_seleccion_2_CellContentDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles grid_seleccion_2.CellContentDoubleClick
 
         If e.RowIndex > -1 Then
 
-            grid_seleccion.Rows.RemoveAt(e.RowIndex)
-            grid_seleccion_2.Rows.RemoveAt(e.RowIndex)
+            QuitarEtiqueta(e.RowIndex)
 
         End If
 
+    End Sub
+
+    ''' <summary>
+    ''' Removes a product row of grid_seleccion together with its units in grid_seleccion_2.
+    ''' </summary>
+    Private Sub QuitarProducto(ByVal fila As Integer)
+        Dim primera As Integer = 0
+        For p As Integer = 0 To fila - 1
+            primera += Val(grid_seleccion.Rows(p).Cells("cantidad_sel").Value)
+        Next
+        For u As Integer = 1 To Val(grid_seleccion.Rows(fila).Cells("cantidad_sel").Value)
+            grid_seleccion_2.Rows.RemoveAt(primera)
+        Next
+        grid_seleccion.Rows.RemoveAt(fila)
+    End Sub
+
+    ''' <summary>
+    ''' Removes one unit of grid_seleccion_2 and takes it off the quantity of the product row it
+    ''' belongs to, which goes when no unit is left.
+    ''' </summary>
+    Private Sub QuitarEtiqueta(ByVal fila As Integer)
+        grid_seleccion_2.Rows.RemoveAt(fila)
+        Dim hasta As Integer = 0
+        For Each producto As DataGridViewRow In grid_seleccion.Rows
+            hasta += Val(producto.Cells("cantidad_sel").Value)
+            If hasta > fila Then
+                producto.Cells("cantidad_sel").Value = CStr(Val(producto.Cells("cantidad_sel").Value) - 1)
+                If Val(producto.Cells("cantidad_sel").Value) = 0 Then grid_seleccion.Rows.Remove(producto)
+                Exit For
+            End If
+        Next
     End Sub
 
     Partial Public Class Etiqueta

@@ -427,7 +427,8 @@ Partial Public Class frm_imprimiretiquetas
         contcodigoBarras = 0
         contcolortalla = 0
         Dim i2, j2 As Integer
-        i2 = 0
+        ' Each page goes on from the first slot that the pages before did not print.
+        i2 = done
         variable = 0
         Dim filas As Double = 0
         filas = Cetiqueta.filas
@@ -463,7 +464,7 @@ Partial Public Class frm_imprimiretiquetas
 
                     Else
 
-                        IZQ = grid_seleccion_2.Rows(n_etiqueta2).Cells(1).Value
+                        IZQ = IIf(IsNothing(grid_seleccion_2.Rows(n_etiqueta2).Cells(1).Value), "", grid_seleccion_2.Rows(n_etiqueta2).Cells(1).Value)
 
                     End If
 
@@ -654,8 +655,8 @@ Partial Public Class frm_imprimiretiquetas
                 Next
 
             Else
-                ' When prices are off, done advances once per sheet row instead of once per label.
-                done += 1
+                ' When prices are off, done advances by the row's slots, as the price pass would.
+                done += columnas
             End If
 
             i2 = etiperlin
@@ -782,6 +783,12 @@ Partial Public Class frm_imprimiretiquetas
             e.HasMorePages = False
 
         End If
+        arial8.Dispose()
+        arial6.Dispose()
+        arial6N.Dispose()
+        arial8N.Dispose()
+        arial201.Dispose()
+        arial22.Dispose()
 
 
     End Sub

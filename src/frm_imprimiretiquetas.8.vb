@@ -135,7 +135,8 @@ Partial Public Class frm_imprimiretiquetas
         unidades_columna_Codigobarras = 0
         unidades_columna_Nombre = 0
         unidades_columna_TCL = 0
-        i = 0
+        ' Each page goes on from the first slot that the pages before did not print.
+        i = cls_frm_imprimiretiquetas_NumeroEtiquetas
         Dim paginas As Integer = 0
         Dim numeroPaginas As Double = 0
         numeroPaginas = 20
@@ -163,7 +164,7 @@ Partial Public Class frm_imprimiretiquetas
                     If insydd_fila_datos < 0 Then
                         Nombre = ""
                     Else
-                        Nombre = Me.grid_seleccion_2.Rows(insydd_fila_datos).Cells(1).Value
+                        Nombre = IIf(IsNothing(Me.grid_seleccion_2.Rows(insydd_fila_datos).Cells(1).Value), "", Me.grid_seleccion_2.Rows(insydd_fila_datos).Cells(1).Value)
                     End If
                     'Solo si no se ha llenado todo el papel es decir el resultado es múltiplo del numero de columnas
                     If unidades_columna_Nombre < cuenta_filas Then
@@ -313,7 +314,7 @@ Partial Public Class frm_imprimiretiquetas
                     i = i + 1
                 Next
             Else
-                cls_frm_imprimiretiquetas_NumeroEtiquetas = cls_frm_imprimiretiquetas_NumeroEtiquetas + 1
+                cls_frm_imprimiretiquetas_NumeroEtiquetas = cls_frm_imprimiretiquetas_NumeroEtiquetas + ColumnasPorPagina
             End If
 
             'imprimir talla y color: (talla: m, color: blanco)
@@ -449,8 +450,9 @@ Partial Public Class frm_imprimiretiquetas
             Dim pvp As String = IIf(IsNothing(Me.grid_seleccion.Rows(registro).Cells(4).Value), "", Me.grid_seleccion.Rows(registro).Cells(4).Value)
             If pvp.Length = 0 Then
                 pvp = "NO DEFINIDO"
+            Else
+                pvp = FormatNumber(pvp, 2) & " " & cls_frm_imprimiretiquetas_Simbolo
             End If
-            pvp = FormatNumber(pvp, 2) & " " & cls_frm_imprimiretiquetas_Simbolo
 
 
             If _Etiqueta.Nombre = True Then
@@ -479,7 +481,7 @@ Partial Public Class frm_imprimiretiquetas
         End While
 
 
-        e.Graphics.DrawString("Laura Gómez", CodigodebarrasN, System.Drawing.Brushes.Black, 0, separacionY + 60)
+        e.Graphics.DrawString("", CodigodebarrasN, System.Drawing.Brushes.Black, 0, separacionY + 60)
     End Sub
 
     ''' <summary>

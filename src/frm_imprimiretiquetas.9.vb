@@ -33,9 +33,8 @@ Partial Public Class frm_imprimiretiquetas
 
     ''' <summary>
     ''' Builds a five-character string from up to five '|'-separated numbers and sends it unchanged
-    ''' to the named printer. Missing fields, and a lone field with no separator, become character
-    ''' 0. For example, "10|20" sends characters 10, 20, 0, 0, 0, and any fields after the fifth are
-    ''' ignored.
+    ''' to the named printer. Missing fields become character 0. For example, "10|20" sends
+    ''' characters 10, 20, 0, 0, 0, and any fields after the fifth are ignored.
     ''' </summary>
     Public Sub CortarTicket(impresora As String, secuencia As String, puerto As String)  'serial/paralelo 
         Dim n1 As String = ""
@@ -43,10 +42,10 @@ Partial Public Class frm_imprimiretiquetas
         Dim n3 As String = ""
         Dim n4 As String = ""
         Dim n5 As String = ""
-        If UBound(Split(secuencia, "|")) > 0 Then n1 = Split(secuencia, "|")(0)
-        If UBound(Split(secuencia, "|")) > 1 Then n2 = Split(secuencia, "|")(1)
-        If UBound(Split(secuencia, "|")) > 2 Then n3 = Split(secuencia, "|")(2)
-        If UBound(Split(secuencia, "|")) > 3 Then n4 = Split(secuencia, "|")(3)
+        If UBound(Split(secuencia, "|")) >= 0 Then n1 = Split(secuencia, "|")(0)
+        If UBound(Split(secuencia, "|")) >= 1 Then n2 = Split(secuencia, "|")(1)
+        If UBound(Split(secuencia, "|")) >= 2 Then n3 = Split(secuencia, "|")(2)
+        If UBound(Split(secuencia, "|")) >= 3 Then n4 = Split(secuencia, "|")(3)
         If UBound(Split(secuencia, "|")) >= 4 Then n5 = Split(secuencia, "|")(4)
 
         ' Val turns a non-numeric field into 0, so a bad field sends character 0 instead of
@@ -161,12 +160,13 @@ Partial Public Class frm_imprimiretiquetas
         j = 0
         k = 0
         l = 0
-        constante_caracteres_articulo = 0
+        ' Each page goes on from the first position that the pages before did not print.
+        constante_caracteres_articulo = listarprodcutos
         Dim hl As Integer = 0
         Dim hck As Double = 0
         hck = 12
         ' At most 12 rows per page; the loop also stops once listarprodcutos reaches the position
-        ' count. constante_caracteres_articulo starts at 0 on every call.
+        ' count. constante_caracteres_articulo starts where the last page stopped.
         While hl < hck And listarprodcutos < contador_prodcutos
             Dim c As New StringFormat
             c.LineAlignment = StringAlignment.Center
@@ -186,7 +186,7 @@ Partial Public Class frm_imprimiretiquetas
                         nombre_articulo = ""
                     Else
 
-                        nombre_articulo = grid_seleccion_2.Rows(contadorx).Cells(1).Value
+                        nombre_articulo = IIf(IsNothing(grid_seleccion_2.Rows(contadorx).Cells(1).Value), "", grid_seleccion_2.Rows(contadorx).Cells(1).Value)
                     End If
 
                     If k < contador_prodcutos Then
@@ -310,9 +310,9 @@ Partial Public Class frm_imprimiretiquetas
                     constante_caracteres_articulo += 1
                 Next
             Else
-                ' With prices turned off, the counter rises once per row instead of once per
-                ' label.
-                listarprodcutos += 1
+                ' With prices turned off, the counter rises by the row's positions, as the price
+                ' pass would.
+                listarprodcutos += cantidad_etiquetas_por_linea
             End If
             constante_caracteres_articulo = r
             'separación vertical desde codigo -pvp
@@ -452,7 +452,7 @@ Partial Public Class frm_imprimiretiquetas
 
         Dim etiquetas As New DatosListados
         Dim n_p As Integer = 1
-        While n_p < numPack
+        While n_p <= numPack
             ' A slot stays empty while it lies before the start position (with comenzarPor 3,
             ' slots 1 and 2) or once the row cursor has moved past the last grid row.
             If contadorx > n_p Or Me.contador_prodcutos > grid_seleccion.Rows.Count - 1 Then
@@ -474,7 +474,7 @@ Partial Public Class frm_imprimiretiquetas
                 ' Writes one slot per copy and stops early when the sheet runs out, leaving the
                 ' remaining copies for the next call.
                 Do Until ii > cantmulticopias
-                    nombredearticulo = grid_seleccion.Rows(Me.contador_prodcutos).Cells(1).Value 'nombre
+                    nombredearticulo = IIf(IsNothing(grid_seleccion.Rows(Me.contador_prodcutos).Cells(1).Value), "", grid_seleccion.Rows(Me.contador_prodcutos).Cells(1).Value) 'nombre
                     If nombredearticulo.Length > 0 Then
                         If nombredearticulo.Length > 20 Then
                             nombredearticulo = nombredearticulo.Substring(0, 20)
@@ -488,7 +488,7 @@ Partial Public Class frm_imprimiretiquetas
 
                     Codigo_de_barras = Codigo_barras_ZipDigit(Codigo_de_barras) 'agregamos 0 al inicio del código
                     codigo = "*" & Codigo_de_barras & "*"
-                    numero = IIf(IsNothing(grid_seleccion.Rows(Me.contador_prodcutos).Cells(4).Value), "", grid_seleccion.Rows(Me.contador_prodcutos).Cells(4).Value)
+                    numero = IIf(IsNothing(grid_seleccion.Rows(Me.contador_prodcutos).Cells(4).Value) OrElse grid_seleccion.Rows(Me.contador_prodcutos).Cells(4).Value.ToString = "", 0, grid_seleccion.Rows(Me.contador_prodcutos).Cells(4).Value)
                     etiquetas.texto(n_p, nombredearticulo)
                     etiquetas.codigo(n_p, codigo)
                     etiquetas.numero(n_p, numero)

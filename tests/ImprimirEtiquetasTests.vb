@@ -102,9 +102,23 @@ Public Class ImprimirEtiquetasTests
 
         PulsarCelda(etiquetas, etiquetas.Columns("nombre_sel_2").Index, 0)
         PulsarCelda(etiquetas, etiquetas.Columns("Borrar").Index, 2)
-        Assert.That({seleccion.Rows.Count, etiquetas.Rows.Count}, Iz.EqualTo({1, 2}))
+        Assert.That({seleccion.Rows.Count, seleccion.Rows(0).Cells(5).Value, etiquetas.Rows.Count}, Iz.EqualTo({1, "2", 2}))
+
+        Pulsar("bt_ver_todos")
+        ElegirFila(1)
+        Control(Of TextBox)("txt_cantidadetiquetas").Text = "2"
+        Pulsar("bt_confirmarcantidad")
         PulsarCelda(seleccion, seleccion.Columns("Borrar2").Index, 0)
-        Assert.That({seleccion.Rows.Count, etiquetas.Rows.Count}, Iz.EqualTo({0, 1}))
+        Assert.That(seleccion.Rows.Cast(Of DataGridViewRow).Select(Function(f) f.Cells(1).Value).ToArray(), Iz.EqualTo({"Pantalón"}))
+        Assert.That(etiquetas.Rows.Cast(Of DataGridViewRow).Select(Function(f) f.Cells(1).Value).ToArray(), Iz.EqualTo({"Pantalón", "Pantalón"}))
+    End Sub
+
+    <Test>
+    Public Sub ElCorteEnviaCadaNumeroDeLaSecuencia()
+        Dim fichero As String = IO.Path.Combine(Application.StartupPath, "raw-printer.bin")
+        IO.File.Delete(fichero)
+        ventana.CortarTicket("Tickets", "27|105", "")
+        Assert.That(IO.File.ReadAllBytes(fichero).Skip(8).ToArray(), Iz.EqualTo(New Byte() {27, 105, 0, 0, 0}))
     End Sub
 
     <Test>
