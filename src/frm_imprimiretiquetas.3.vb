@@ -243,9 +243,8 @@ Partial Public Class frm_imprimiretiquetas
     End Function
     ''' <summary>
     ''' Appends rows to grid_productos and never clears it, so callers empty the grid first when
-    ''' they want a fresh list. Profiles 2, 5 and 23 read articulos_ho, profiles 4, 22 and 8 read
-    ''' articulos, and the rest read pru_barras; the order of the checks decides which table a mixed
-    ''' profile gets.
+    ''' they want a fresh list. Profiles 4, 22 and 8 read articulos, checked first so that 22 is not
+    ''' taken for 2, profiles 2, 5 and 23 read articulos_ho, and the rest read pru_barras.
     ''' </summary>
     Public Sub cargartodosproductos()
         sumacantidades = 0
@@ -258,10 +257,10 @@ Partial Public Class frm_imprimiretiquetas
 
 
         Dim select_productos As String = "select * from pru_barras"
-        If perfilactual.Contains("2") Or perfilactual.Contains("5") Or perfilactual.Contains("23") Then
-            select_productos = "select * from articulos_ho where articulo_restaurante <> '' "
-        ElseIf perfilactual.Contains("4") Or perfilactual.Contains("22") Or perfilactual.Contains("8") Then
+        If perfilactual.Contains("4") Or perfilactual.Contains("22") Or perfilactual.Contains("8") Then
             select_productos = "select * from articulos where art_plantilla_bar <> '' "
+        ElseIf perfilactual.Contains("2") Or perfilactual.Contains("5") Or perfilactual.Contains("23") Then
+            select_productos = "select * from articulos_ho where articulo_restaurante <> '' "
         End If
         Dim reader As DataTableReader = objbbdd.ConsultaBD_DataTableReader(select_productos)
         While reader.Read
@@ -275,7 +274,7 @@ Partial Public Class frm_imprimiretiquetas
                     Dim readerdif As DataTableReader = objbbdd.ConsultaBD_DataTableReader(selectdiferentes)
                     While readerdif.Read
                         nombre = readerdif("descripcion")
-                        codigo = readerdif("")
+                        codigo = readerdif("codigo")
                         precio = readerdif("precio")
                         diferentes = readerdif("codigo_dif_varios")
                         codigoescrito = readerdif("cod_escrito")
@@ -341,7 +340,7 @@ Partial Public Class frm_imprimiretiquetas
 
     ''' <summary>
     ''' With a code typed in, the code is kept in codigo_buscar, the grid is emptied and the search
-    ''' runs. With an empty box it falls back to listing every product without emptying the grid.
+    ''' runs. With an empty box the grid is emptied and every product is listed.
     ''' </summary>
     Private Sub Bt_buscarcodigo_Click(sender As Object, e As EventArgs) Handles bt_buscarcodigo.Click
 
@@ -355,6 +354,9 @@ Partial Public Class frm_imprimiretiquetas
             End While
             Buscarproductoporcodigo()
         Else
+            While grid_productos.Rows.Count > 0
+                grid_productos.Rows.RemoveAt(0)
+            End While
             cargartodosproductos()
         End If
 

@@ -106,8 +106,8 @@ Partial Public Class frm_imprimiretiquetas
                             While dr_kardex_documento.Read = True
 
                                 _codigo = dr_kardex_documento("codigo_producto")
-                                _referencia = dr_kardex_documento("referencia")
-                                _marca = dr_kardex_documento("marca")
+                                _referencia = IIf(IsDBNull(dr_kardex_documento("referencia")), "", dr_kardex_documento("referencia"))
+                                _marca = IIf(IsDBNull(dr_kardex_documento("marca")), "", dr_kardex_documento("marca"))
                                 _precio = dr_kardex_documento("precio")
 
                                 If _kardex <> "" Then
@@ -154,7 +154,7 @@ Partial Public Class frm_imprimiretiquetas
                             ' reference only as the combined text in column 0.
                             _codigo = DR_Kardex("codigo_interno")
                             _producto = DR_Kardex("descripcion")
-                            _marca_referencia = DR_Kardex("marca_ref")
+                            _marca_referencia = IIf(IsDBNull(DR_Kardex("marca_ref")), "", DR_Kardex("marca_ref"))
                             _precio = DR_Kardex("precio_1")
 
                             _fila = grid_productos.RowCount
@@ -180,7 +180,7 @@ Partial Public Class frm_imprimiretiquetas
                         ' identifier group test no longer holds here.
                         _codigo = DR_Kardex("codigo_interno")
                         _producto = DR_Kardex("descripcion")
-                        _marca_referencia = DR_Kardex("marca_ref")
+                        _marca_referencia = IIf(IsDBNull(DR_Kardex("marca_ref")), "", DR_Kardex("marca_ref"))
                         _precio = DR_Kardex("precio_1")
 
                         _fila = grid_productos.RowCount
@@ -253,8 +253,8 @@ Partial Public Class frm_imprimiretiquetas
                             While dr_kardex_documento_2.Read = True
 
                                 _codigo = dr_kardex_documento_2("codigo_producto")
-                                _referencia = dr_kardex_documento_2("referencia")
-                                _marca = dr_kardex_documento_2("marca")
+                                _referencia = IIf(IsDBNull(dr_kardex_documento_2("referencia")), "", dr_kardex_documento_2("referencia"))
+                                _marca = IIf(IsDBNull(dr_kardex_documento_2("marca")), "", dr_kardex_documento_2("marca"))
                                 _precio = dr_kardex_documento_2("precio")
 
                                 ' As in the first lookup, a non-empty kardex text replaces each
@@ -292,7 +292,7 @@ Partial Public Class frm_imprimiretiquetas
                             ' brand and reference cells left blank.
                             _codigo = DR_Kardex_2("codigo_interno")
                             _producto = DR_Kardex_2("descripcion")
-                            _marca_referencia = DR_Kardex_2("marca_ref")
+                            _marca_referencia = IIf(IsDBNull(DR_Kardex_2("marca_ref")), "", DR_Kardex_2("marca_ref"))
                             _precio = DR_Kardex_2("precio_1")
 
                             _fila = grid_productos.RowCount
@@ -318,7 +318,7 @@ Partial Public Class frm_imprimiretiquetas
                         ' point.
                         _codigo = DR_Kardex_2("codigo_interno")
                         _producto = DR_Kardex_2("descripcion")
-                        _marca_referencia = DR_Kardex_2("marca_ref")
+                        _marca_referencia = IIf(IsDBNull(DR_Kardex_2("marca_ref")), "", DR_Kardex_2("marca_ref"))
                         _precio = DR_Kardex_2("precio_1")
 
                         _fila = grid_productos.RowCount

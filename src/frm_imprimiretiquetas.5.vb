@@ -60,13 +60,13 @@ Partial Public Class frm_imprimiretiquetas
         ' Single quotes are doubled so the search text stays inside the SQL literal, and % on both
         ' sides makes it a substring match; "aceite" becomes like '%aceite%'. The name search is
         ' the default when orden matches neither keyword group.
-        Dim sql As String = "Select id_producto From productos where nombre_producto like '%" & Replace(nombrebuscar, "'", "''") & "%'"
+        Dim sql As String = "Select * From productos where nombre_producto like '%" & Replace(nombrebuscar, "'", "''") & "%'"
         ' "codigo de barras" also contains "codigo", so any orden with "codigo" or "id" switches
         ' to matching on id_producto.
         If orden.Contains("codigo de barras") Or orden.Contains("codigo") Or orden.Contains("id") Then
-            sql = "SELECT id_producto from productos where id_producto  like '%" & Replace(nombrebuscar, "'", "''") & "%'"
+            sql = "SELECT * from productos where id_producto  like '%" & Replace(nombrebuscar, "'", "''") & "%'"
         ElseIf orden.Contains("nombre de producto") Or orden.Contains("producto") Or orden.Contains("nombre") Then
-            sql = "Select id_producto From productos where nombre_producto like '%" & Replace(nombrebuscar, "'", "''") & "%'"
+            sql = "Select * From productos where nombre_producto like '%" & Replace(nombrebuscar, "'", "''") & "%'"
         End If
         Dim guardar_datos As DataTableReader = ConexionBD.ConsultaBD_DataTableReader(sql)
         While guardar_datos.Read
@@ -77,18 +77,18 @@ Partial Public Class frm_imprimiretiquetas
                 If esproductoescaneable(codigoproducto) Then
                     ' Each scannable product can have several container variants, and each variant
                     ' becomes its own grid row under the same product id in cell 5.
-                    Dim sqlescaneable As String = "select id_producto_escaneable from productosescaneables where id_producto = " & codigoproducto
+                    Dim sqlescaneable As String = "select * from productosescaneables where id_producto = " & codigoproducto
                     Dim escan As DataTableReader = ConexionBD.ConsultaBD_DataTableReader(sqlescaneable)
                     While (escan.Read)
 
                         nombre = escan("tamaño_envase")
-                        cantidad = escan("cantidad")
+                        cantidad = IIf(IsDBNull(escan("cantidad")), "", escan("cantidad"))
                         ' IIf evaluates both branches, but IsDBNull picks the result, so a
                         ' database null becomes an empty string.
                         cantidad = IIf(IsDBNull(escan("cantidad")), "", escan("cantidad"))
                         precio = IIf(IsDBNull(escan("precio")), "", escan("precio"))
                         marcatb = IIf(IsDBNull(escan("marca_tanqueBD")), "", escan("marca_tanqueBD"))
-                        marca = escan("marca_tanqueBD")
+                        marca = IIf(IsDBNull(escan("marca_tanqueBD")), "", escan("marca_tanqueBD"))
                         codigo = IIf(IsDBNull(escan("id_producto_escaneable")), "", escan("id_producto_escaneable"))
                         marcatb = IIf(IsDBNull(escan("marca_tanqueBD")), "", escan("marca_tanqueBD"))
                         fila = grid_productos.RowCount

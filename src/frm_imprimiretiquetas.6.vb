@@ -114,8 +114,8 @@ Partial Public Class frm_imprimiretiquetas
             End If
 
             Dim Mostrarpreciototal As Boolean = False
-            If Not IsDBNull(lector("Fecha_vencimiento")) Then
-                If lector("Fecha_vencimiento") = "Si" Then
+            If Not IsDBNull(lector("Mostrarpreciototal")) Then
+                If lector("Mostrarpreciototal") = "Si" Then
                     Mostrarpreciototal = True
                 End If
             End If

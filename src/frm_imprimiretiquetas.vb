@@ -133,8 +133,8 @@ Partial Public Class frm_imprimiretiquetas
         ' Or evaluates both Contains calls. When the condition holds, the form marks itself as a
         ' catalogue and replaces the empty idiomaActual with "Catalogo_de_articulos". Both
         ' catalogue names lead to that same value.
-        If LCase(ConexionBD._conexion.ConnectionString).Contains("Catalogo_de_articulos") Or
-           LCase(ConexionBD._conexion.ConnectionString).Contains("Catalogo_de_compras") Then
+        If LCase(ConexionBD._conexion.ConnectionString).Contains("catalogo_de_articulos") Or
+           LCase(ConexionBD._conexion.ConnectionString).Contains("catalogo_de_compras") Then
             esCatalogoDeArticulos = True
             idiomaActual = "Catalogo_de_articulos"
         End If
@@ -167,8 +167,8 @@ Partial Public Class frm_imprimiretiquetas
         ' Unlike the other constructor, this one never sets Codigoidioma, so it keeps the Long
         ' default of 0.
         Me.TraducirFormulario()
-        If LCase(ConexionBD._conexion.ConnectionString).Contains("Catalogo_de_articulos") Or
-           LCase(ConexionBD._conexion.ConnectionString).Contains("Catalogo_de_compras") Then
+        If LCase(ConexionBD._conexion.ConnectionString).Contains("catalogo_de_articulos") Or
+           LCase(ConexionBD._conexion.ConnectionString).Contains("catalogo_de_compras") Then
             esCatalogoDeArticulos = True
             idiomaActual = "Catalogo_de_articulos"
         End If

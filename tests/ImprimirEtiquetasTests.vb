@@ -143,14 +143,14 @@ Public Class ImprimirEtiquetasTests
 
     <Test>
     Public Sub ElegirUnDisenoCargaSuPlantilla()
-        bd.GrabacionBD("INSERT INTO Etiquetas (ID_Etiqueta, UnidadMedida, X, tipoCodigobarras) VALUES (4, 'Gramo', 12, 'Zebra')")
+        bd.GrabacionBD("INSERT INTO Etiquetas (ID_Etiqueta, UnidadMedida, Fecha_vencimiento, Mostrarpreciototal, X, tipoCodigobarras) VALUES (4, 'Gramo', 'No', 'Si', 12, 'Zebra')")
         Control(Of Control)("frImprimirAPartir").Visible = True
         Pulsar("cmdBoton")
 
         Assert.That(Control(Of Label)("lblNomEtiqueta").Text, Iz.EqualTo("1,40,1"))
         Assert.That(Control(Of Control)("frImprimirAPartir").Visible, Iz.False)
         Dim plantilla As Object = GetType(frm_imprimiretiquetas).GetField("Cetiqueta", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(ventana)
-        Assert.That({plantilla.A, plantilla.Impresora}, Iz.EqualTo({12, "Zebra"}))
+        Assert.That({plantilla.A, plantilla.Impresora, plantilla.Nombre, plantilla.Nombre_centrado}, Iz.EqualTo({12, "Zebra", False, True}))
     End Sub
 
 End Class
