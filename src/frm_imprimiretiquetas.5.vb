@@ -254,7 +254,7 @@ Partial Public Class frm_imprimiretiquetas
         grid_productos.Visible = True
         lb_titulogrid.Visible = True
         Me.txt_codigoproducto.Text = ""
-        ' An empty name box loads every product through cargartodosproductos, while text of one or
+        ' An empty name box empties the list and loads every product, while text of one or
         ' two characters does nothing and keeps the old rows. Pressing Enter in the box instead
         ' shows a prompt when it is empty.
         If Me.txt_nombreproducto.Text <> "" Then
@@ -267,6 +267,9 @@ Partial Public Class frm_imprimiretiquetas
                 Buscarproductopornombre()
             End If
         Else
+            While grid_productos.Rows.Count > 0
+                grid_productos.Rows.RemoveAt(0)
+            End While
             cargartodosproductos()
         End If
 
