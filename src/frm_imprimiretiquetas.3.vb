@@ -339,24 +339,21 @@ Partial Public Class frm_imprimiretiquetas
     End Sub
 
     ''' <summary>
-    ''' With a code typed in, the code is kept in codigo_buscar, the grid is emptied and the search
-    ''' runs. With an empty box the grid is emptied and every product is listed.
+    ''' The grid is emptied first. With a code typed in, the code is kept in codigo_buscar and the
+    ''' search runs; with an empty box every product is listed.
     ''' </summary>
     Private Sub Bt_buscarcodigo_Click(sender As Object, e As EventArgs) Handles bt_buscarcodigo.Click
 
         grid_productos.Visible = True
         lb_titulogrid.Visible = True
         txt_nombreproducto.Text = ""
+        While grid_productos.Rows.Count > 0
+            grid_productos.Rows.RemoveAt(0)
+        End While
         If Not txt_codigoproducto.Text = "" Then
             codigo_buscar = txt_codigoproducto.Text
-            While grid_productos.Rows.Count > 0
-                grid_productos.Rows.RemoveAt(0)
-            End While
             Buscarproductoporcodigo()
         Else
-            While grid_productos.Rows.Count > 0
-                grid_productos.Rows.RemoveAt(0)
-            End While
             cargartodosproductos()
         End If
 

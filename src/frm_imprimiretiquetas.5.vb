@@ -82,7 +82,6 @@ Partial Public Class frm_imprimiretiquetas
                     While (escan.Read)
 
                         nombre = escan("tamaño_envase")
-                        cantidad = IIf(IsDBNull(escan("cantidad")), "", escan("cantidad"))
                         ' IIf evaluates both branches, but IsDBNull picks the result, so a
                         ' database null becomes an empty string.
                         cantidad = IIf(IsDBNull(escan("cantidad")), "", escan("cantidad"))

@@ -480,8 +480,6 @@ Partial Public Class frm_imprimiretiquetas
 
         End While
 
-
-        e.Graphics.DrawString("", CodigodebarrasN, System.Drawing.Brushes.Black, 0, separacionY + 60)
     End Sub
 
     ''' <summary>
