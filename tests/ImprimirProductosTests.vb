@@ -4,15 +4,23 @@ Imports System.Windows.Forms
 <TestFixture>
 Public Class ImprimirProductosTests
 
-    <Test>
-    Public Sub MuestraLosDisenosYLaCantidadSoloAdmiteCifras()
+    Private bd As ConexionBD
+
+    ''' <summary>Opens the window for product 7 on a database with two layouts, Colgante and Oblea.</summary>
+    Private Function AbrirConDosDisenos() As frmImprimirProductos
         BaseDePrueba.Crear("PruebaProducto")
-        Dim bd As ConexionBD = ConexionBD.AbrirConexionXTipoPrograma("PruebaProducto")
+        bd = ConexionBD.AbrirConexionXTipoPrograma("PruebaProducto")
         bd.GrabacionBD("INSERT INTO ARTICULOS (CODIGO, NOMBRE, REFERENCIA, PVP) VALUES (7, 'Camisa', '8412345678905', '19,90')")
-        bd.GrabacionBD("INSERT INTO ETIQUETAS (ID_Etiqueta, CODIGO, NOMBRE, COLUMNAS) VALUES (1, 2, 'Oblea', 2)")
+        bd.GrabacionBD("INSERT INTO ETIQUETAS (ID_Etiqueta, CODIGO, NOMBRE, COLUMNAS, Ver_Nombre, IMPRESORA) VALUES (1, 2, 'Oblea', 2, '1', 'Mostrador')")
         bd.GrabacionBD("INSERT INTO ETIQUETAS (ID_Etiqueta, CODIGO, NOMBRE, COLUMNAS) VALUES (2, 1, 'Colgante', 1)")
         Dim ventana As New frmImprimirProductos(bd._conexion, "C:", "\Datos", New Redimensionar(bd._conexion, "C:", "\Datos"), "CAS", New Drawing.Point(0, 0), New Drawing.Size(800, 600), 7)
         ventana.Show()
+        Return ventana
+    End Function
+
+    <Test>
+    Public Sub MuestraLosDisenosYLaCantidadSoloAdmiteCifras()
+        Dim ventana As frmImprimirProductos = AbrirConDosDisenos()
 
         Dim disenos As ComboBox = ventana.Controls.Find("cmbEtiquetas", True)(0)
         Assert.That(disenos.Items.Cast(Of Object).Select(Function(i) i.ToString()).ToArray(), Iz.EqualTo({"Colgante", "Oblea"}))
@@ -30,13 +38,7 @@ Public Class ImprimirProductosTests
 
     <Test>
     Public Sub ElegirUnDisenoPreparaSuImpresora()
-        BaseDePrueba.Crear("PruebaProducto")
-        Dim bd As ConexionBD = ConexionBD.AbrirConexionXTipoPrograma("PruebaProducto")
-        bd.GrabacionBD("INSERT INTO ARTICULOS (CODIGO, NOMBRE, REFERENCIA, PVP) VALUES (7, 'Camisa', '8412345678905', '19,90')")
-        bd.GrabacionBD("INSERT INTO ETIQUETAS (ID_Etiqueta, CODIGO, NOMBRE, COLUMNAS, Ver_Nombre, IMPRESORA) VALUES (1, 2, 'Oblea', 2, '1', 'Mostrador')")
-        bd.GrabacionBD("INSERT INTO ETIQUETAS (ID_Etiqueta, CODIGO, NOMBRE, COLUMNAS) VALUES (2, 1, 'Colgante', 1)")
-        Dim ventana As New frmImprimirProductos(bd._conexion, "C:", "\Datos", New Redimensionar(bd._conexion, "C:", "\Datos"), "CAS", New Drawing.Point(0, 0), New Drawing.Size(800, 600), 7)
-        ventana.Show()
+        Dim ventana As frmImprimirProductos = AbrirConDosDisenos()
         Dim disenos As ComboBox = ventana.Controls.Find("cmbEtiquetas", True)(0)
         Dim etiqueta = Function() GetType(frmImprimirProductos).GetField("pWriter", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(ventana)
 
@@ -51,7 +53,7 @@ Public Class ImprimirProductosTests
     <Test>
     Public Sub UnaVentanaCerradaSeAbreDeNuevoConLaMonedaBase()
         BaseDePrueba.Crear("QS_A00000548F051")
-        Dim bd As ConexionBD = ConexionBD.AbrirConexionXTipoPrograma("QS_A00000548F051")
+        bd = ConexionBD.AbrirConexionXTipoPrograma("QS_A00000548F051")
         bd.GrabacionBD("INSERT INTO EMPRESA (MONEDA, MONEDA_BASE) VALUES ('EUR', 'USD')")
         Dim abrir = Function() frmImprimirProductos.Instance(bd._conexion, "C:", "\Datos", New Redimensionar(bd._conexion, "C:", "\Datos"), "CAS", New Drawing.Point(0, 0), New Drawing.Size(800, 600), 7)
         Dim primera As frmImprimirProductos = abrir()
