@@ -20,17 +20,14 @@ Public Class ConexionBD
     ' Con este metodo realizamos la conexion a la base de datos
     Public Shared Function AbrirConexion() As ConexionBD
         Dim tipoPrograma As String = ""
-        Dim bEsRemoto As Boolean = False
         Dim rutaExe As String = ""
         '
         ' Pedimos la base de datos a la que conectar
         '
         rutaExe = InputBox("Introduzca el PREFIJO de la Base de Datos (componente del nombre de las tablas) a la que desea conectar. ", "Gestión de Bases de Datos")
-        Dim lUsuarios_ins As Long = -1
         Select Case Trim(rutaExe)
             Case "dbo_remoto"
                 tipoPrograma = "dbo_remoto"
-                bEsRemoto = True
 
             Case "Activos"
                 tipoPrograma = "Activos"
@@ -84,9 +81,6 @@ Public Class ConexionBD
         ' Rellenamos cadena de conexion
         If tipoPrograma.Length > 0 Then
             conex = "Provider=Microsoft.ACE.OLEDB.12.0; data Source=" & tipoPrograma & ".mdb"
-            If bEsRemoto = True Then
-                conex = "Provider=Microsoft.ACE.OLEDB.12.0; data Source=" & tipoPrograma & ".mdb"
-            End If
             ' creamos la conexion a la base de datos
             oConex = New OleDb.OleDbConnection(conex)
             Try
@@ -103,7 +97,6 @@ Public Class ConexionBD
     ' Con este metodo realizamos la conexion a la base de datos del tipo de programa indicado
     Public Shared Function AbrirConexionXTipoPrograma(ByVal tipoPrograma As String) As ConexionBD
         Dim conex As String = ""
-        Dim lUsuarios_ins As Long = -1
         Dim oConex As OleDb.OleDbConnection
         ' Rellenamos cadena de conexion
         If tipoPrograma.Length > 0 Then
@@ -139,13 +132,11 @@ Public Class ConexionBD
             consulta = Regex.Replace(consulta, "Like", " LIKE ", RegexOptions.IgnoreCase)
             consulta = Regex.Replace(consulta, "\bNot(\s|\t)*Like", " NOT LIKE ", RegexOptions.IgnoreCase)
         End If
-        Dim dr As OleDb.OleDbDataReader
-        Dim oComando_bd As New OleDb.OleDbCommand
+        Dim oComando_bd As OleDb.OleDbCommand = Nothing
 
         Try
             oComando_bd = New OleDb.OleDbCommand(consulta, _conexion)
-            dr = oComando_bd.ExecuteReader()
-            ConsultaBD = dr
+            ConsultaBD = oComando_bd.ExecuteReader()
         Catch ex As OleDb.OleDbException
         Catch ex As Exception
         End Try
@@ -175,15 +166,13 @@ Public Class ConexionBD
             consulta = Regex.Replace(consulta, "Like", " LIKE ", RegexOptions.IgnoreCase)
             consulta = Regex.Replace(consulta, "\bNot(\s|\t)*Like", " NOT LIKE ", RegexOptions.IgnoreCase)
         End If
-        Dim dr As DataTableReader
         Dim da As OleDb.OleDbDataAdapter
         Dim dt As DataTable
         Try
             da = New OleDb.OleDbDataAdapter(consulta, _conexion)  ' realizamos la consulta a la tabla
             dt = New DataTable                  ' creamos un datatable
             da.Fill(dt)                              ' paso el resulado al table
-            dr = dt.CreateDataReader()              ' cargamos un data reader
-            ConsultaBD_DataTableReader = dr               ' retornamos el reader de respuesta
+            ConsultaBD_DataTableReader = dt.CreateDataReader()  ' retornamos un data reader de respuesta
         Catch ex As OleDb.OleDbException
             If _isSQLite Then
                 ' Si es SQLite, facilitamos la información sobre el error
@@ -245,7 +234,7 @@ Public Class ConexionBD
             consulta = Regex.Replace(consulta, "Like", " LIKE ", RegexOptions.IgnoreCase)
             consulta = Regex.Replace(consulta, "\bNot(\s|\t)*Like", " NOT LIKE ", RegexOptions.IgnoreCase)
         End If
-        Dim oComando_bd As New OleDb.OleDbCommand
+        Dim oComando_bd As OleDb.OleDbCommand = Nothing
         Try
             oComando_bd = New OleDb.OleDbCommand(consulta, _conexion)
             GrabacionBD = oComando_bd.ExecuteNonQuery
@@ -539,7 +528,6 @@ Public Class ConexionBD
             End If
         Next ' proximo campo
         GRL = Mid(GRL, 1, Len(GRL) - 1)
-        GRL = GRL
         obt_GRL_update = GRL
     End Function
     ' Con esta funcion montamos GRL_update con los campos referidos al alias del registro
@@ -619,8 +607,6 @@ Public Class ConexionBD
         Dim campo2_incidencia As String = ""
         Dim campo3_incidencia As String = ""
         '
-        consulta = ""
-        '
         ' Caso de que no se detalle la modificación, simplemente incidenciamos que existe una modificación de ese registro
         '
         If DetalleModificacion = "" Then
@@ -663,20 +649,6 @@ Public Class ConexionBD
                                                         ByVal codigoIncidencia As String, ByVal codEmpleado_Autor As Long, Optional ByVal textolibreincidencia As String = "")
         Dim consulta As String = ""
         '
-        Dim valor1_anterior As String = ""
-        Dim valor1_nuevo As String = ""
-        Dim valor2_anterior As String = ""
-        Dim valor2_nuevo As String = ""
-        Dim valor3_anterior As String = ""
-        Dim valor3_nuevo As String = ""
-        '
-        Dim campo1_incidencia As String = ""
-        Dim campo2_incidencia As String = ""
-        Dim campo3_incidencia As String = ""
-        '
-        consulta = ""
-        '
-        '
         ' Obtenemos el siguiente codigo de posicion de incidencia
         Dim codigoLinia As Long = obtenerCodigoIncidencia(codigoIncidencia, condicion)
         '
@@ -709,7 +681,6 @@ Public Class ConexionBD
     ' Obtenemos el maximo de lineas que va teniendo una misma incidencia para un mismo registro
     Friend Function obtenerCodigoIncidencia(ByVal codigoIncidencia As String, ByVal condIncidencia As String) As Long
         obtenerCodigoIncidencia = 1
-        Dim cadena_consulta As String = "select Max(CodigoPosicionModificacion) as maximo"
         Dim consulta As String = "Select Max(CodigoPosicionModificacion) as maximo from [Incidencias] where CodigoIncidencia = ? and [CondicionRegistroIncidencia]= ?"
         '
         Dim dr As DataTableReader = Nothing
@@ -874,8 +845,6 @@ Public Class ConexionBD
         cadenaSql = Replace(cadenaSql, "|*|", "", 1)
         ' Llamamos al generador de ruta donde sacar los comandos de actualizacion a la BD remota
         Dim rutaMigracion = ObtenerRuta(False)
-        rutaMigracion = rutaMigracion
-        Dim i = FreeFile()
         Dim archMigracion As String
         If tienda = "NOLIMIT" Then
             archMigracion = IO.Path.Combine(rutaMigracion, "micosto2")

@@ -126,7 +126,7 @@ Public Class frmAsistente
         obtenerNombreBD = ""
 
         'Conexión a una BDE  o a una BD mdb
-        obtenerNombreBD = Split(Path.GetFileName(conn.DataSource), My.Resources.TodosResources.Espa_o2)(0)
+        obtenerNombreBD = Split(Path.GetFileName(conn.DataSource), My.Resources.TodosResources.Español2)(0)
 
         ' For connection strings that contain either provider marker, the Database property
         ' replaces the name taken from the file.

@@ -52,9 +52,9 @@ Namespace My.Resources
             End Get
         End Property
 
-        Friend Shared ReadOnly Property Espa_o2() As String
+        Friend Shared ReadOnly Property Español2() As String
             Get
-                Return Texto("Espa_o2")
+                Return Texto("Español2")
             End Get
         End Property
 
