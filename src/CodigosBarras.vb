@@ -17,7 +17,7 @@ Public Module CodigosBarras
         Return ChrW(valor + 100)
     End Function
 
-    Public Function c9f911a1c34a6b808e3bb56534d8ea270(ByVal codigo As String) As String
+    Public Function Code39(ByVal codigo As String) As String
         Dim resultado As String = ""
         For Each caracter As Char In UCase(codigo)
             If "0123456789ABCDEFGHIJKLMNOPQRSTUVWXYZ-. $/+%".Contains(caracter) Then resultado &= caracter

@@ -138,9 +138,9 @@ Partial Public Class frm_imprimiretiquetas
             End If
             If et.Codigobarras = True Then
 
-                ' The code cell is passed through c9f911a1c34a6b808e3bb56534d8ea270 and wrapped on
+                ' The code cell is passed through Code39 and wrapped on
                 ' both ends with the "asterisk" setting before it is drawn in the barcode font.
-                codigo = c9f911a1c34a6b808e3bb56534d8ea270(codigo)
+                codigo = Code39(codigo)
 
                 codigo = ConfigurationSettings.AppSettings("asterisk") & codigo & ConfigurationSettings.AppSettings("asterisk")
                 e.Graphics.DrawString(codigo, cb, Brushes.Black, x, y)
@@ -315,7 +315,7 @@ Partial Public Class frm_imprimiretiquetas
 
                 ' The same code transform and "asterisk" wrapping as the small layout, drawn at
                 ' the larger barcode size.
-                codigo = c9f911a1c34a6b808e3bb56534d8ea270(codigo)
+                codigo = Code39(codigo)
                 codigo = ConfigurationSettings.AppSettings("asterisk") & codigo & ConfigurationSettings.AppSettings("asterisk")
                 x = e.PageSettings.PrintableArea.Width / 2
                 e.Graphics.DrawString(codigo, cb, Brushes.Black, x + 30, y, format)

@@ -363,7 +363,6 @@ Public Class frm_principal
         botonAnterior = Nothing
     End Sub
 
-    Dim Cfila As Integer
     Dim botonAnterior As Button = Nothing
     Dim botonAnterior2 As Button = Nothing
     Dim anchoOriginal As Integer

@@ -10,7 +10,7 @@ Public Class CodigosBarrasTests
 
     <Test>
     Public Sub Code39SoloGuardaSusCaracteresEnMayusculas()
-        Assert.That(c9f911a1c34a6b808e3bb56534d8ea270("ref-12_ñ/a"), Iz.EqualTo("REF-12/A"))
+        Assert.That(Code39("ref-12_ñ/a"), Iz.EqualTo("REF-12/A"))
     End Sub
 
 End Class
