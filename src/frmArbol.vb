@@ -18,8 +18,6 @@ Partial Public Class frmArbol
     Dim proc As String
     Dim _reTamaño As Redimensionar
     Dim nombreBD As String = ""
-    Dim textoPrimerPlano As String = ""
-    Dim textoForegroundWindow As String = ""
     Private _coloreado As Colorear
     Private _ancho As Double
     Private _alto As Double

@@ -179,8 +179,6 @@ Partial Public Class frmArbol
     ''' becomes False, and the connection object is still handed back to the caller.
     ''' </summary>
     Public Function AbrirConexionNuevo(ByRef conexion As OleDbConnection) As Boolean
-        Dim objDataAdapater As System.Data.OleDb.OleDbDataAdapter = Nothing
-
         Dim strconn As String = ObtenerTextoTraduccion(14792)
         conexion = New OleDbConnection(strconn)
         Dim Abierto As Boolean = True
