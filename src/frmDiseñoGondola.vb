@@ -939,9 +939,7 @@ Public Class frmDiseñoGondola
     ''' </summary>
     Private Sub PrintPage(ByVal o As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs)
         Dim font As New Font(Chr(67) & Chr(111) & Chr(117) & Chr(114) & Chr(105) & Chr(101) & Chr(114), 9, FontStyle.Regular)
-        Dim fontfooter As New Font(Chr(67) & Chr(111) & Chr(117) & Chr(114) & Chr(105) & Chr(101) & Chr(114), 9, FontStyle.Bold)
         Dim font2 As New Font(Chr(67) & Chr(50) & Chr(68) & Chr(77) & Chr(51) & Chr(65) & Chr(34), 20, FontStyle.Regular) 'PhoneCode  fuente codigo de barras
-        Dim font22 As New Font(Chr(67) & Chr(50) & Chr(68) & Chr(77) & Chr(51) & Chr(65) & Chr(34), 20, FontStyle.Bold)   'PhoneCode  fuente codigo de barras
         Dim x As Single = 5
         Dim y As Single = 0
         Dim vuelta As Integer = 1
@@ -990,7 +988,6 @@ Public Class frmDiseñoGondola
         Dim font23 As New Font(Chr(67) & Chr(111) & Chr(117) & Chr(114) & Chr(105) & Chr(101) & Chr(114), 10, FontStyle.Bold)
         Dim fontpargo As New Font(Chr(67) & Chr(111) & Chr(117) & Chr(114) & Chr(105) & Chr(101) & Chr(114), 20, FontStyle.Bold)
         Dim font2 As New Font(Chr(67) & Chr(50) & Chr(68) & Chr(77) & Chr(51) & Chr(65) & Chr(34), 20, FontStyle.Regular) 'PhoneCode  fuente codigo de barras
-        Dim fontg As New Font(Chr(67) & Chr(50) & Chr(68) & Chr(77) & Chr(51) & Chr(65) & Chr(34), 20, FontStyle.Bold) 'PhoneCode  fuente codigo de barras
         Dim x As Single = 5
         Dim y As Single = 0
         Dim vuelta As Integer = 1

@@ -19,7 +19,6 @@ Partial Public Class frmDiseñoFolio
     ''' boxes are shown.
     ''' </summary>
     Dim path_imagen As String = ""
-    Dim id_etiqueta As Long
 
     ''' <summary>
     ''' Printer name handed to the PrintDocument by the test-print click.
@@ -122,7 +121,6 @@ Partial Public Class frmDiseñoFolio
         Dim aA As Integer = Val(txt_a.Text) * 3.78    '11.81 30 mm margen izq
         ' Note the crossed letters: txt_c feeds bA while txt_b feeds the horizontal gap cA below.
         Dim bA As Integer = Val(txt_c.Text) * 3.78  '23.81 60 mm falto de margen sup
-        Dim Altura_insectiones As Integer = Val(txt_f.Text) * 3.78
 
         Dim cA As Integer = Val(txt_b.Text) * 3.78 '3.53 9 mm separacion entre etiquetas
         Dim eA As Integer = Val(txt_e.Text) * 3.78   '47.24 120 mm espacio entre nuevafila

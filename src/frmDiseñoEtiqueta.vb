@@ -799,7 +799,6 @@ Public Class frmDiseñoEtiqueta
             da.Fill(dt)
 
             dr = dt.NewRow()
-            Dim Entrado As Boolean = False, i As Integer = 0
 
             dr.Item(A.cd188035d643df823d8061b07a78f90de.cb12915521fa73a8e06a79dd9cbd913ee(20057)) = codigoNuevagEtiqueta
 
@@ -1224,9 +1223,7 @@ Public Class frmDiseñoEtiqueta
     ''' </summary>
     Private Sub PintDocDosColumna(ByVal sender As System.Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs)
         Dim myFont As New Font(A.cd188035d643df823d8061b07a78f90de.cb12915521fa73a8e06a79dd9cbd913ee(21090), 9, FontStyle.Regular)
-        Dim myFont_neg As New Font(A.cd188035d643df823d8061b07a78f90de.cb12915521fa73a8e06a79dd9cbd913ee(21090), 9, FontStyle.Bold)
         Dim myFont_cb As New Font(A.cd188035d643df823d8061b07a78f90de.cb12915521fa73a8e06a79dd9cbd913ee(21105), 20, FontStyle.Regular)
-        Dim myFont_cb_neg As New Font(A.cd188035d643df823d8061b07a78f90de.cb12915521fa73a8e06a79dd9cbd913ee(21105), 20, FontStyle.Bold)
 
         Dim yPos As Single = 5, xPos As Single = 0
         Dim linea As Integer = 1
@@ -1283,9 +1280,7 @@ Public Class frmDiseñoEtiqueta
     ''' </summary>
     Private Sub PintDocUnaColumna(ByVal sender As System.Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs)
         Dim myFont_column2 As New Font(A.cd188035d643df823d8061b07a78f90de.cb12915521fa73a8e06a79dd9cbd913ee(21090), 12, FontStyle.Regular)
-        Dim myFont_neg_column2 As New Font(A.cd188035d643df823d8061b07a78f90de.cb12915521fa73a8e06a79dd9cbd913ee(21090), 12, FontStyle.Bold)
         Dim myFont_cb_colum2 As New Font(A.cd188035d643df823d8061b07a78f90de.cb12915521fa73a8e06a79dd9cbd913ee(21105), 24, FontStyle.Regular)
-        Dim myFont_cb_neg_colum2 As New Font(A.cd188035d643df823d8061b07a78f90de.cb12915521fa73a8e06a79dd9cbd913ee(21105), 24, FontStyle.Bold)
 
         Dim yPos As Single = 5, xPos As Single = 0
         Dim linea As Integer = 1
