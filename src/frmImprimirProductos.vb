@@ -3,7 +3,7 @@
 ' of labels on the printer named by the chosen layout. Construction wires up the database
 ' connection, position, controls and optional translation; Load then collapses the window so
 ' tmrAbrir can slide it open from its bottom edge. Picking a layout in cmbEtiquetas builds
-' pWriter, which the Button1 click handler requires before choosing one of three PrintPage
+' etiquetaSeleccionada, which the Button1 click handler requires before choosing one of three PrintPage
 ' handlers by printer type and column count. After a print the shared instance is cleared and
 ' tmrCerrar slides the window shut and closes it. Product data, layout and quantity live in form
 ' fields that the print handlers read directly.
@@ -41,38 +41,24 @@ Public Class frmImprimirProductos
     ''' Single shared window handed out by Instance; it is set back to Nothing after a print so that
     ''' the next Instance call builds a fresh form.
     ''' </summary>
-    Private Shared m_vb As frmImprimirProductos
+    Private Shared _instancia As frmImprimirProductos
     Dim codProducto As Integer
     Dim miconexion As ConexionBD
-    Dim ds As New DataSet
-    Dim cargado As Boolean = False
-    Dim cadenaSQL As String = ""
-    Dim codigoSeleccionado As Long = -1
-    Dim textoBusqueda As String
     Dim Cantidad As Long = 0
-    Dim nombreTabla As String
-    Dim filaActual As Integer
     Dim nombreEtiqueta As String
-    Dim cadImpresora As String
-    Dim puertoImpresora As String
-    Dim secApertura As String
     ''' <summary>
     ''' Layout loaded by CargarEtiquetas for the selected combo entry; Nothing until a layout has
     ''' been chosen, which the Button1 handler checks before printing.
     ''' </summary>
-    Dim pWriter As Etiqueta
+    Dim etiquetaSeleccionada As Etiqueta
     Dim columnas As Integer = 1
     Dim filasEtiquetas As Integer = 0
-    Dim copias As Integer = 1
-    Dim alineacion As Integer = 0
     ''' <summary>
     ''' Number of labels to print, parsed from the quantity box just before printing and used as the
     ''' loop bound in every PrintPage handler.
     ''' </summary>
     Dim CantidadEtiqs As Integer = 0
-    Dim miTamFuente As Integer = 0
     Dim verCodigoBarras As String
-    Dim codigoBarrasTexto As String
     Friend posicionVentana As Point
     Friend tamanoVentana As Size
     ''' <summary>
@@ -84,11 +70,8 @@ Public Class frmImprimirProductos
     ''' Running count of labels drawn, incremented once per label by every PrintPage handler and
     ''' never reset here, so it keeps growing across prints in the same form.
     ''' </summary>
-    Dim miotra As Integer = 0
-    Dim contador As Integer = 0
+    Dim etiquetasDibujadas As Integer = 0
     Dim moneda As String = ""
-    Dim fila As Integer = 0
-    Dim columna As Integer = 0
     ''' <summary>
     ''' Comma-separated list of decimal character codes handed to CortarTicket after some print
     ''' paths.
@@ -107,8 +90,8 @@ Public Class frmImprimirProductos
     ''' Target height and top of the window, saved in Load before the window is collapsed; tmrAbrir
     ''' grows back towards them.
     ''' </summary>
-    Dim miAltoImportante As Integer
-    Dim miPosImportante As Integer
+    Dim altoVentanaAbierta As Integer
+    Dim topVentanaAbierta As Integer
 
     ''' <summary>
     ''' Constructor de la clase
@@ -179,12 +162,12 @@ Public Class frmImprimirProductos
             ' First call, or a call after the window was closed, creates the window with the given
             ' arguments; later calls only bring the open window forward and ignore every argument,
             ' including a different product code.
-            If m_vb Is Nothing OrElse m_vb.IsDisposed Then
-                m_vb = New frmImprimirProductos(conexion, disco, proc, tamaño, idiomaTrad, posicion, dimensiones, _codProducto)
+            If _instancia Is Nothing OrElse _instancia.IsDisposed Then
+                _instancia = New frmImprimirProductos(conexion, disco, proc, tamaño, idiomaTrad, posicion, dimensiones, _codProducto)
             Else
-                m_vb.Activate()
+                _instancia.Activate()
             End If
-            Return m_vb
+            Return _instancia
         End Get
     End Property
 
@@ -288,10 +271,10 @@ Public Class frmImprimirProductos
         ' its top moved down by the full height; the bottom edge stays where it will end up, and
         ' tmrAbrir, enabled in the designer, grows it upwards. For example, top 100 and height 330
         ' become top 430 and height 0.
-        miPosImportante = Me.Top
-        miAltoImportante = Me.Height
+        topVentanaAbierta = Me.Top
+        altoVentanaAbierta = Me.Height
         Me.Height = 0
-        Me.Top = Me.Top + miAltoImportante
+        Me.Top = Me.Top + altoVentanaAbierta
 
         ' The background takes the bar colour from Colorear, which lanzarPrincipal has already
         ' created.
@@ -303,7 +286,7 @@ Public Class frmImprimirProductos
 
     ''' <summary>
     ''' Runs once from Load: currency first, then the list of layouts, then the product row; no
-    ''' layout is selected yet, so pWriter stays Nothing until the user picks one.
+    ''' layout is selected yet, so etiquetaSeleccionada stays Nothing until the user picks one.
     ''' </summary>
     Public Sub pantallainicial()
 
@@ -381,8 +364,8 @@ Public Class frmImprimirProductos
     End Sub
 
     ''' <summary>
-    ''' Loads one ETIQUETAS row into a new Etiqueta stored in pWriter and sets tipo_impresora; if no
-    ''' row matches, pWriter and tipo_impresora keep whatever the previous selection left.
+    ''' Loads one ETIQUETAS row into a new Etiqueta stored in etiquetaSeleccionada and sets tipo_impresora; if no
+    ''' row matches, etiquetaSeleccionada and tipo_impresora keep whatever the previous selection left.
     ''' </summary>
     Private Sub CargarEtiquetas(ByVal codEtiqueta As Integer)
         Dim tablaal As DataTableReader = miconexion.ConsultaBD_DataTableReader("SELECT * From etiquetas WHERE codigo=" & codEtiqueta & "")
@@ -483,9 +466,9 @@ Public Class frmImprimirProductos
             Dim cImpresora As String = IIf(IsDBNull(tablaal("IMPRESORA")), "", tablaal("IMPRESORA"))
             Dim lvfecha As Date = IIf(IsDBNull(tablaal("FECHA")), DateTime.Now, tablaal("FECHA"))
 
-            ' The Etiqueta is rebuilt on every selection, so pWriter always reflects the combo's
+            ' The Etiqueta is rebuilt on every selection, so etiquetaSeleccionada always reflects the combo's
             ' current entry when one was found.
-            pWriter = New Etiqueta(lvcodigo, lvnombreetiqueta, lvnombre, lvnombrenegr, lvnombrecent, lvtalla, lvtallanegr, lvtallacent, lvcolor, lvcolornegr, lvcolorcent, lvpvp, lvpvpnegr, lvpvpcent,
+            etiquetaSeleccionada = New Etiqueta(lvcodigo, lvnombreetiqueta, lvnombre, lvnombrenegr, lvnombrecent, lvtalla, lvtallanegr, lvtallacent, lvcolor, lvcolornegr, lvcolorcent, lvpvp, lvpvpnegr, lvpvpcent,
              lvcodigobarras, lvcodigobarrasnegr, lvcodigobarrascent, lva, lvb, lvc, lvd, lve, lvf, lvfilas, lvcolumnas, lvaltoetiqueta, lvanchoetiqueta, lvaltopapel, lvanchopapel, cImpresora, lvfecha)
 
         End If
@@ -504,8 +487,8 @@ Public Class frmImprimirProductos
     Private Sub ButtonOk_Click(sender As Object, e As EventArgs) Handles Button1.Click
 
         If txt_cantidadetiquetas.Text.Length > 0 Then
-            If Not IsNothing(pWriter) Then
-                If pWriter.Impresora.Length > 0 Then
+            If Not IsNothing(etiquetaSeleccionada) Then
+                If etiquetaSeleccionada.Impresora.Length > 0 Then
 
                     ' tipo_impresora must match these strings exactly, including case; an empty or
                     ' unknown type falls through to the general paper path.
@@ -517,18 +500,18 @@ Public Class frmImprimirProductos
                         ' Print runs the handler for one page, and the handler never sets
                         ' HasMorePages, so every label is drawn onto that single page.
                         Dim document As PrintDocument = New PrintDocument()
-                        document.PrinterSettings.PrinterName = pWriter.Impresora
+                        document.PrinterSettings.PrinterName = etiquetaSeleccionada.Impresora
                         AddHandler document.PrintPage, AddressOf PrintPageHandler
                         document.Print()
                         'Corto ticket
                         If secCierreCaja.Length > 0 Then
                             ' CortarTicket is always called on this path because secCierreCaja was
                             ' just set to a non-empty list.
-                            CortarTicket(pWriter.Impresora, secCierreCaja, "")
+                            CortarTicket(etiquetaSeleccionada.Impresora, secCierreCaja, "")
                         End If
                         ' Clearing the shared instance lets Instance build a new window next time,
                         ' while tmrCerrar shrinks and closes this one.
-                        m_vb = Nothing
+                        _instancia = Nothing
                         codigolista1 = 0
                         tmrCerrar.Enabled = True
                     Else
@@ -548,11 +531,11 @@ Public Class frmImprimirProductos
                                 secCierreCaja = "27,100,7"
                             End If
                         End If
-                        document.PrinterSettings.PrinterName = pWriter.Impresora
+                        document.PrinterSettings.PrinterName = etiquetaSeleccionada.Impresora
                         ' A layout with exactly two columns uses the two-column handler; every
                         ' other column count, including the default 1, uses the centred
                         ' single-column handler.
-                        If pWriter.Columnas = 2 Then
+                        If etiquetaSeleccionada.Columnas = 2 Then
                             AddHandler document.PrintPage, AddressOf PrintPageHandlerJoyas
                         Else
                             AddHandler document.PrintPage, AddressOf PrintPageHandler_Otros
@@ -562,11 +545,11 @@ Public Class frmImprimirProductos
                         If tipo_impresora.Length > 0 Then
                             If tipo_impresora = "CODIGOS DE BARRAS" Then
                                 If secCierreCaja.Length > 0 Then
-                                    CortarTicket(pWriter.Impresora, secCierreCaja, "")
+                                    CortarTicket(etiquetaSeleccionada.Impresora, secCierreCaja, "")
                                 End If
                             End If
                         End If
-                        m_vb = Nothing
+                        _instancia = Nothing
                         codigolista1 = 0
                         tmrCerrar.Enabled = True
                     End If
@@ -594,13 +577,11 @@ Public Class frmImprimirProductos
         Dim filaSup As Integer = 0
         Dim fuente As Font = New Font("Courier New", 10, FontStyle.Regular)
         Dim fuente20n As Font = New Font("Courier New", 20, FontStyle.Regular) 'para textos normales
-        Dim fuente30b As Font = New Font("Courier New", 20, FontStyle.Bold) 'para textos en negrita
         Dim fuente2 As Font = New Font("Courier New", 30, FontStyle.Bold) 'para el pvp
         'codigos de barras
         Dim fuente10n As Font = New Font("Courier New", 10, FontStyle.Regular) 'para textos normales
         Dim fuente10b As Font = New Font("Courier New", 10, FontStyle.Bold) 'para textos en negrita
         Dim fuente20nb As Font = New Font("Code 39 Barcode", 20, FontStyle.Regular) 'para textos normales
-        Dim fuente20nCodigos As Font = New Font("Code 39 Barcode", 20, FontStyle.Bold) 'para textos en negrita
         Dim Linea As Single = 5 'separación respecto a la parte superior de la hoja.
         Dim x As Single = 0
         Dim ctd As Integer = 1
@@ -621,16 +602,16 @@ Public Class frmImprimirProductos
             ' is a point.
             precio = FormatNumber(precio, 2) & " " & moneda
 
-            If pWriter.Nombre = True Then
+            If etiquetaSeleccionada.Nombre = True Then
                 ' The name wraps at 35 characters per line, and the returned value becomes the top
                 ' of the next field.
                 Linea = DibujarCadenaComoParrafo(ev.Graphics, nombre, fuente20n, x, Linea, 35)
             End If
-            If pWriter.Pvp = True Then
+            If etiquetaSeleccionada.Pvp = True Then
                 ev.Graphics.DrawString(precio, fuente2, Brushes.Black, x + 70, Linea)
                 Linea += ev.Graphics.MeasureString(precio, fuente2).Height
             End If
-            If pWriter.Codigobarras = True Then
+            If etiquetaSeleccionada.Codigobarras = True Then
                 codigobarras = codigobarras1(codigobarras)
                 ' The asterisks are the start and stop characters of Code 39, drawn here with the
                 ' font named "Code 39 Barcode".
@@ -640,14 +621,14 @@ Public Class frmImprimirProductos
             End If
             ' The separator is drawn only when at least one field is shown, so a layout with none
             ' of these flags adds nothing per label.
-            If pWriter.Nombre = True OrElse pWriter.Pvp = True OrElse pWriter.Codigobarras = True Then
+            If etiquetaSeleccionada.Nombre = True OrElse etiquetaSeleccionada.Pvp = True OrElse etiquetaSeleccionada.Codigobarras = True Then
                 Dim cSep As String = "-----------------------------------------------------------------------------------------"
                 ev.Graphics.DrawString(cSep, fuente, Brushes.Black, 0, Linea)
                 Linea += ev.Graphics.MeasureString(cSep, fuente).Height
             End If
             x = 0
             ctd += 1
-            miotra += 1
+            etiquetasDibujadas += 1
         End While
 
         ev.Graphics.DrawString(".", fuente20n, Brushes.Black, 0, Linea + 60)
@@ -747,7 +728,6 @@ Public Class frmImprimirProductos
     Private Sub PrintPageHandlerJoyas(ByVal sender As Object, ByVal ev As PrintPageEventArgs)
         Dim filaSup As Integer = 0
         Dim fuente9n As Font = New Font("Courier New", 9, FontStyle.Regular) 'para textos normales 
-        Dim fuente9b As Font = New Font("Courier New", 9, FontStyle.Bold) 'para textos en negrita 
         Dim fuente20n As Font = New Font("Code 39 Barcode", 20, FontStyle.Regular) 'para textos normales 
         Dim fuente20nb As Font = New Font("Code 39 Barcode", 20, FontStyle.Bold) 'para textos en negrita
 
@@ -779,7 +759,7 @@ Public Class frmImprimirProductos
                 Linea = Linea1
             End If
 
-            If pWriter.Nombre = True Then
+            If etiquetaSeleccionada.Nombre = True Then
 
                 ev.Graphics.DrawString(nombre, fuente9n, Brushes.Black, x, Linea)
                 Linea += ev.Graphics.MeasureString(nombre, fuente9n).Height
@@ -791,7 +771,7 @@ Public Class frmImprimirProductos
                 End If
 
             End If
-            If pWriter.Pvp = True Then
+            If etiquetaSeleccionada.Pvp = True Then
 
                 ev.Graphics.DrawString(conmoneda, fuente9n, Brushes.Black, x, Linea)
                 Linea += ev.Graphics.MeasureString(conmoneda, fuente9n).Height
@@ -804,7 +784,7 @@ Public Class frmImprimirProductos
 
             End If
 
-            If pWriter.Codigobarras = True Then
+            If etiquetaSeleccionada.Codigobarras = True Then
 
                 codigobarras = codigobarras1(codigobarras)
                 codigobarras = "*" & codigobarras & "*"
@@ -819,12 +799,12 @@ Public Class frmImprimirProductos
 
             End If
 
-            If pWriter.Talla = True Then
+            If etiquetaSeleccionada.Talla = True Then
                 ev.Graphics.DrawString(tallaProducto, fuente9n, Brushes.Black, x, Linea)
                 ' When both size and colour are shown they share one line: the size is drawn
                 ' without advancing, and the colour block below moves right by the size's width
                 ' and then advances.
-                If pWriter.Color = False Then
+                If etiquetaSeleccionada.Color = False Then
                     Linea += ev.Graphics.MeasureString(tallaProducto, fuente9n).Height
 
                     If ctd Mod 2 = 0 Then
@@ -836,7 +816,7 @@ Public Class frmImprimirProductos
                 End If
 
             End If
-            If pWriter.Color = True Then
+            If etiquetaSeleccionada.Color = True Then
                 ' The colour line advances by the height of the size text, which uses the same
                 ' font, so both columns keep the same spacing.
                 x += ev.Graphics.MeasureString(tallaProducto, fuente9n).Width
@@ -859,7 +839,7 @@ Public Class frmImprimirProductos
             End If
             x = 0
             ctd += 1
-            miotra += 1
+            etiquetasDibujadas += 1
         End While
         ' The closing dot is placed 50 units below the left column's cursor.
         ev.Graphics.DrawString(".", fuente9n, Brushes.Black, 0, Linea1 + 50)
@@ -879,7 +859,6 @@ Public Class frmImprimirProductos
         Dim fuente10n As Font = New Font("Courier New", 10, FontStyle.Regular) 'para textos normales 
         Dim fuente10b As Font = New Font("Courier New", 10, FontStyle.Bold) 'para textos en negrita 
         Dim fuente24n As Font = New Font("Code 39 Barcode", 24, FontStyle.Regular) 'para textos normales 
-        Dim fuente24b As Font = New Font("Code 39 Barcode", 24, FontStyle.Bold) 'para textos en negrita
         Dim Linea As Single = 5 'separación respecto a la parte superior de la hoja.
         Dim x As Single = 0
         Dim ctd As Integer = 1
@@ -894,7 +873,7 @@ Public Class frmImprimirProductos
             conMoneda = "P:" & conMoneda & " " & moneda
 
 
-            If pWriter.Nombre = True Then
+            If etiquetaSeleccionada.Nombre = True Then
                 ' With a centred StringFormat the x given is the centre of the text, so half the
                 ' printable width centres it on the page; x is reset to 0 after each field.
                 x = ev.PageSettings.PrintableArea.Width / 2
@@ -902,14 +881,14 @@ Public Class frmImprimirProductos
                 x = 0
                 Linea += ev.Graphics.MeasureString(nombre, fuente).Height
             End If
-            If pWriter.Pvp = True Then
+            If etiquetaSeleccionada.Pvp = True Then
                 x = ev.PageSettings.PrintableArea.Width / 2
                 ev.Graphics.DrawString(conMoneda, fuenteb, Brushes.Black, x, Linea, sf)
                 x = 0
                 Linea += ev.Graphics.MeasureString(conMoneda, fuenteb).Height
             End If
 
-            If pWriter.Codigobarras = True Then
+            If etiquetaSeleccionada.Codigobarras = True Then
                 codigobarras = codigobarras1(codigobarras)
                 codigobarras = "*" & codigobarras & "*"
                 x = ev.PageSettings.PrintableArea.Width / 2
@@ -918,10 +897,10 @@ Public Class frmImprimirProductos
                 Linea += ev.Graphics.MeasureString(codigobarras, fuente24n).Height
             End If
 
-            If pWriter.Talla = True Then
+            If etiquetaSeleccionada.Talla = True Then
                 x = ev.PageSettings.PrintableArea.Width / 2
                 ev.Graphics.DrawString(tallaProducto, fuente10n, Brushes.Black, x + 30, Linea)
-                If pWriter.Color = False Then
+                If etiquetaSeleccionada.Color = False Then
                     ' The size or colour line advances the cursor only when either text is
                     ' non-empty, so empty fields leave no blank line.
                     If tallaProducto.Length > 0 Or colorProducto.Length > 0 Then
@@ -929,7 +908,7 @@ Public Class frmImprimirProductos
                     End If
                 End If
             End If
-            If pWriter.Color = True Then
+            If etiquetaSeleccionada.Color = True Then
                 x += ev.Graphics.MeasureString(tallaProducto, fuente10n).Width
                 ev.Graphics.DrawString(colorProducto, fuente, Brushes.Black, x + 35, Linea)
                 If tallaProducto.Length > 0 Or colorProducto.Length > 0 Then
@@ -942,7 +921,7 @@ Public Class frmImprimirProductos
             Linea += ev.Graphics.MeasureString(".", fuente).Height
             x = 0
             ctd += 1
-            miotra += 1
+            etiquetasDibujadas += 1
         End While
         ev.Graphics.DrawString(".", fuente, Brushes.Black, 0, Linea + 60)
     End Sub
@@ -1003,10 +982,10 @@ Public Class frmImprimirProductos
         ' The last tick snaps to the saved height and top, which matters when the height is not a
         ' multiple of 5; for example a target of 333 reaches 335 after 67 ticks and is set back to
         ' 333.
-        If Me.Height >= miAltoImportante Then
+        If Me.Height >= altoVentanaAbierta Then
             tmrAbrir.Enabled = False
-            Me.Height = miAltoImportante
-            Me.Top = miPosImportante
+            Me.Height = altoVentanaAbierta
+            Me.Top = topVentanaAbierta
         End If
     End Sub
 

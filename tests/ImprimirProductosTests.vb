@@ -40,7 +40,7 @@ Public Class ImprimirProductosTests
     Public Sub ElegirUnDisenoPreparaSuImpresora()
         Dim ventana As frmImprimirProductos = AbrirConDosDisenos()
         Dim disenos As ComboBox = ventana.Controls.Find("cmbEtiquetas", True)(0)
-        Dim etiqueta = Function() GetType(frmImprimirProductos).GetField("pWriter", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(ventana)
+        Dim etiqueta = Function() GetType(frmImprimirProductos).GetField("etiquetaSeleccionada", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(ventana)
 
         disenos.SelectedIndex = 1
         Assert.That({etiqueta().Codigo, etiqueta().Impresora, etiqueta().Columnas, etiqueta().Nombre}, Iz.EqualTo({"2", "Mostrador", 2, True}))
