@@ -9,7 +9,6 @@
 Imports System.Data.OleDb
 Imports System.Drawing.Printing
 Imports Newtonsoft.Json.Linq
-Imports CodigoBarras.ModuloEtiquetas
 Imports System.ComponentModel
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
@@ -22,7 +21,6 @@ Partial Public Class frm_imprimiretiquetas
     ''' field.
     ''' </summary>
     Dim conexion As OleDbConnection
-    Dim cnx As OleDbConnection
     Dim Redimensionar As Redimensionar
     Dim Colores As Colorear
     ''' <summary>
@@ -30,23 +28,18 @@ Partial Public Class frm_imprimiretiquetas
     ''' </summary>
     Dim strdisco As String
     Dim strproc As String
-    Dim httplocalio As Double
-    Dim local As Double
     Dim idiomaTraduccion As String
     Dim nombrebd As String
     Dim base_de_datos_local As String
     Dim Idiomas As Idiomas
     Dim Codigoidioma As Long
-    Dim _disco As Integer
     Dim idiomaActual As String = ""
     Dim esCatalogoDeArticulos As Boolean = False
-    Dim esONLINE As Boolean = True
     ''' <summary>
     ''' The single form returned by Instance. Because it is Shared, every caller of Instance in the
     ''' application gets this one object.
     ''' </summary>
     Private Shared instancia As frm_imprimiretiquetas
-    Dim gridcargado As Boolean = True
     Private components As System.ComponentModel.IContainer
 
     Friend WithEvents Borrar2 As System.Windows.Forms.DataGridViewImageColumn
@@ -56,39 +49,11 @@ Partial Public Class frm_imprimiretiquetas
     Dim identificador_empresa As String = ""
     Dim codigo_buscar As String = ""
     Dim kardex_documento As String = ""
-    Dim dsEtiquetas As New DataSet()
-    Dim hayCambios As Boolean = False
-    Dim codigoSeleccionado As String = ""
-    Dim idEtiqueta As Long = -1
-    Dim nombreEtiqueta As String
-    Dim totalEtiquetas As Long = 0
-    Dim textoBusqueda As String
-    Dim filaSeleccionada As Integer
     Dim codigoProducto As String
-    Dim nombreProducto As String
-    Dim tallaProducto As String
-    Dim colorProducto As String
-    Dim etiquetaActual As Etiqueta
-    ''' <summary>
-    ''' The start column and row default to 1, while the running column and row counters begin at 0.
-    ''' </summary>
-    Dim columnaInicio As Integer = 1
-    Dim columnaActual As Integer = 0
-    Dim filaInicio As Integer = 1
-    Dim filaActual As Integer = 0
-    Dim totalImpresas As Integer = 0
-    Dim posicionEtiqueta As Integer = 0
     Dim impresora As String
-    Dim tipoPapel As String
     Friend posicionInicial As System.Drawing.Point
     Friend tamañoInicial As System.Drawing.Size
-    Dim formatoEtiqueta As String = ""
-    Dim anchoEtiqueta As Integer = 0
-    Dim altoEtiqueta As Integer = 0
-    Dim nombreFormato As String = ""
     Friend WithEvents objpanel_Imp As ObjetoPanel
-    Dim margenIzquierdo As Integer = 0
-    Dim margenSuperior As Integer = 0
     ''' <summary>
     ''' These two fields are Public, so code outside the form can set them directly.
     ''' </summary>

@@ -11,7 +11,6 @@ Partial Public Class frm_imprimiretiquetas
 
     Private dtConexionBD As OleDbConnection
     Dim cConexionInformes As OleDbConnection
-    Dim cr As Redimensionar
     Private cUsuario As String
     Private cDatosConfiguracion As String
     Private dAnchoInicial As Double

@@ -78,7 +78,6 @@ Partial Public Class frm_imprimiretiquetas
         py = (Me.pagina.A * 3.78)
 
         Dim pygap As Integer = (Me.pagina.C * 3.78) ' separación vertical entre lineas
-        Dim pxgap As Integer = (Me.pagina.F * 3.78) 'separación horizontal entre lineas
         Dim pledge As Integer = (Me.pagina.B * 3.78)
         Dim pxwidth As Integer = (Me.pagina.Anchopapel * 3.78) 'ancho maximo
         Dim cantidad_etiquetas_por_linea As Integer = Me.pagina.Columnas 'etiquetas por linea

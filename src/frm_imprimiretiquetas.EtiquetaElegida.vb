@@ -6,31 +6,13 @@
 ' the results into an Etiqueta object kept in a form field, sets the unit of measure and
 ' print-from values, and toggles the print-from panel from the unit.
 Option Explicit On
-Imports CodigoBarras.ConfiguracionAplicación
 Imports System.Drawing.Printing
 Imports Microsoft.Reporting.WinForms
 Imports LocucionVoz
 Imports Newtonsoft.Json
-Imports CodigoBarras.APIDatosPeso
 
 Partial Public Class frm_imprimiretiquetas
     Inherits System.Windows.Forms.Form
-
-    ''' <summary>
-    ''' Supplies the focus and normal background colours applied when the form resets after an
-    ''' entry.
-    ''' </summary>
-    Dim ColoreoGeneralTXT As Colorear
-    ''' <summary>
-    ''' Connection used to fetch the label row; it must be assigned before the loader runs.
-    ''' </summary>
-    Dim _ObjetoConexion As ConexionBD
-
-    ''' <summary>
-    ''' Unused: Enter keeps the quantity box's raw text in cantidadetiquetastxt, as the confirm
-    ''' button does.
-    ''' </summary>
-    Dim CantidadEtiquetas_ As String
 
     ''' <summary>
     ''' Last layout built by the loader; it is replaced only when a row is found, so an ID with no

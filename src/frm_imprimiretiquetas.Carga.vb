@@ -9,16 +9,9 @@ Imports System.Data.OleDb
 Partial Public Class frm_imprimiretiquetas
     Inherits System.Windows.Forms.Form
 
-    ''' <summary>
-    ''' Passed to ConexionBD on load; every later query goes through objbbdd, so objbbdd must be
-    ''' created before any other method runs.
-    ''' </summary>
-    Dim cn As OleDbConnection
-    Dim objshare As Colorear
     Dim perfilactual As String = ""
     Dim codigoproductolector As Integer
     Dim objbbdd As ConexionBD
-    Dim codigo_produc As String
     ''' <summary>
     ''' Holds the codigo of the product row being read in cargartodosproductos, and Existemas uses
     ''' it to look that product up in pru_barras.

@@ -318,8 +318,6 @@ Partial Public Class frm_imprimiretiquetas
 
         'desplazamiento a derecha de una etiqueta a otra
         Dim width As Single = 0
-        Dim altoSpin As Boolean = True
-        Dim anchoSpin As Boolean = True
         Dim he As Single
         Dim margenalto As Single = 8
         Dim margenalto2 As Single = 22

@@ -17,8 +17,6 @@ Partial Public Class frm_imprimiretiquetas
     ''' Contains on it throws if it is Nothing, so it must be set before any search.
     ''' </summary>
     Dim orden As String
-    Dim conection As ConexionBD
-    Dim codigobuscar As String
     Dim nombrebuscar As String
     ''' <summary>
     ''' Index of the grid_productos row last clicked, which cargaretiquetasseleccionada copies from;

@@ -250,7 +250,6 @@ Partial Public Class frm_imprimiretiquetas
         Dim fuente As Font = New Font(ConfigurationSettings.AppSettings("F"), 10, FontStyle.Regular)
         Dim f_b As Font = New Font(ConfigurationSettings.AppSettings("F"), 10, FontStyle.Bold)
         Dim fuente2 As Font = New Font(ConfigurationSettings.AppSettings("F"), 10, FontStyle.Regular)
-        Dim f_b2 As Font = New Font(ConfigurationSettings.AppSettings("F"), 10, FontStyle.Bold)
         Dim cb As New Font(ConfigurationSettings.AppSettings("F_CB"), 24, FontStyle.Regular)
         Dim cb_b As New Font(ConfigurationSettings.AppSettings("F_CB"), 24, FontStyle.Bold)
 

@@ -57,8 +57,6 @@ Partial Public Class frm_imprimiretiquetas
         Dim Cadena As String
         Dim cuenta_filas As Integer = 0
         Dim fila As Single = 0
-        Dim ContinuaBuscando As Boolean = True
-        Dim TerminaPagina As Boolean = True
         Dim Separacion As Single
         ' Used as the point size of the text fonts; it is set below to 18 or 10.
         Dim SeparacionY As Single = 8
@@ -412,14 +410,10 @@ Partial Public Class frm_imprimiretiquetas
         'Primer registro mostrado
         Dim registro As Integer = 0
         Dim Fuente As New Font("Arial", 10, System.Drawing.FontStyle.Regular)
-        Dim FuentePVP As New Font("Arial", 15, System.Drawing.FontStyle.Regular)
-        Dim FuentePVPn As New Font("Arial", 15, System.Drawing.FontStyle.Bold)
         Dim FuentePVPGRANDE As New Font("Arial", 30, System.Drawing.FontStyle.Bold)
         Dim Fuente2 As New Font("Arial", 10, System.Drawing.FontStyle.Regular)
         Dim Fuente2n As New Font("Arial", 10, System.Drawing.FontStyle.Bold)
         Dim Codigodebarras As New Font("Code 128", 20, System.Drawing.FontStyle.Regular)
-        Dim CodigodebarrasN As New Font("Code 128", 20, System.Drawing.FontStyle.Bold)
-        Dim total_etiquetas As Integer
 
         'Posicion ultima fila
         Dim fila As Single = 5
