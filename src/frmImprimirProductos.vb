@@ -3,10 +3,10 @@
 ' of labels on the printer named by the chosen layout. Construction wires up the database
 ' connection, position, controls and optional translation; Load then collapses the window so
 ' tmrAbrir can slide it open from its bottom edge. Picking a layout in cmbEtiquetas builds
-' etiquetaSeleccionada, which the Button1 click handler requires before choosing one of three PrintPage
-' handlers by printer type and column count. After a print the shared instance is cleared and
-' tmrCerrar slides the window shut and closes it. Product data, layout and quantity live in form
-' fields that the print handlers read directly.
+' etiquetaSeleccionada, which the Button1 click handler requires before choosing one of three
+' PrintPage handlers by printer type and column count. After a print the shared instance is
+' cleared and tmrCerrar slides the window shut and closes it. Product data, layout and quantity
+' live in form fields that the print handlers read directly.
 Imports System.Data.OleDb
 Imports System.IO
 Imports System.Drawing.Printing
@@ -364,8 +364,9 @@ Public Class frmImprimirProductos
     End Sub
 
     ''' <summary>
-    ''' Loads one ETIQUETAS row into a new Etiqueta stored in etiquetaSeleccionada and sets tipo_impresora; if no
-    ''' row matches, etiquetaSeleccionada and tipo_impresora keep whatever the previous selection left.
+    ''' Loads one ETIQUETAS row into a new Etiqueta stored in etiquetaSeleccionada and sets
+    ''' tipo_impresora; if no row matches, etiquetaSeleccionada and tipo_impresora keep whatever the
+    ''' previous selection left.
     ''' </summary>
     Private Sub CargarEtiquetas(ByVal codEtiqueta As Integer)
         Dim tablaal As DataTableReader = miconexion.ConsultaBD_DataTableReader("SELECT * From etiquetas WHERE codigo=" & codEtiqueta & "")
@@ -466,8 +467,8 @@ Public Class frmImprimirProductos
             Dim cImpresora As String = IIf(IsDBNull(tablaal("IMPRESORA")), "", tablaal("IMPRESORA"))
             Dim lvfecha As Date = IIf(IsDBNull(tablaal("FECHA")), DateTime.Now, tablaal("FECHA"))
 
-            ' The Etiqueta is rebuilt on every selection, so etiquetaSeleccionada always reflects the combo's
-            ' current entry when one was found.
+            ' The Etiqueta is rebuilt on every selection, so etiquetaSeleccionada always reflects the
+            ' combo's current entry when one was found.
             etiquetaSeleccionada = New Etiqueta(lvcodigo, lvnombreetiqueta, lvnombre, lvnombrenegr, lvnombrecent, lvtalla, lvtallanegr, lvtallacent, lvcolor, lvcolornegr, lvcolorcent, lvpvp, lvpvpnegr, lvpvpcent,
              lvcodigobarras, lvcodigobarrasnegr, lvcodigobarrascent, lva, lvb, lvc, lvd, lve, lvf, lvfilas, lvcolumnas, lvaltoetiqueta, lvanchoetiqueta, lvaltopapel, lvanchopapel, cImpresora, lvfecha)
 

@@ -469,7 +469,8 @@ Partial Public Class frm_imprimiretiquetas
     End Sub
 
     ''' <summary>
-    ''' A double click on cell content in grid_seleccion_2 removes that unit, as its delete column does.
+    ''' A double click on cell content in grid_seleccion_2 removes that unit, as its delete column
+    ''' does.
     ''' </summary>
     Private Sub grid_seleccion_2_CellContentDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles grid_seleccion_2.CellContentDoubleClick
 
